@@ -1,0 +1,125 @@
+Imports System.Windows.Forms
+Imports System.IO
+
+Module ModuleChange
+    ''' <summary>
+    ''' DoRChange runs on a thread-pool thread through BeginInvoke. NameChanged is sent back to the
+    ''' form's thread when the moves end.
+    ''' </summary>
+    Private Delegate Sub NameChanged(ByRef Owner As FormMain)
+    Private Delegate Sub DoRChange(ByRef Owner As FormMain, ByRef OldNames() As String, _
+        ByRef NewNames() As String, ByVal IsFile As Boolean, ByVal CompleteCallBack As NameChanged)
+
+    Private Function GetOldNames(ByRef Owner As FormMain) As String()
+        Dim TempCombo As ComboLine = Owner.ComboListCommon.Lines(0)
+        Dim I As Integer = 0
+        If Owner.Check.Checked Then
+            Dim TempArray(Owner.ListFiles.CheckedItems.Count - 1) As String
+            For Each Item As ListViewItem In Owner.ListFiles.CheckedItems
+                TempArray(I) = Item.Tag
+                I += 1
+            Next
+            Return TempArray
+        Else
+            Dim TempArray(Owner.ListFiles.SelectedItems.Count - 1) As String
+            For Each Item As ListViewItem In Owner.ListFiles.SelectedItems
+                TempArray(I) = Item.Tag
+                I += 1
+            Next
+            Return TempArray
+        End If
+    End Function
+
+    Private Function GetNewNames(ByRef Owner As FormMain) As String()
+        Dim TempCombo As ComboLine = Owner.ComboListCommon.Lines(0)
+        Dim I As Integer = 0
+        If Owner.Check.Checked Then
+            Dim TempArray(Owner.ListFiles.CheckedItems.Count - 1) As String
+            For Each Item As ListViewItem In Owner.ListFiles.CheckedItems
+                TempArray(I) = Item.Text
+                I += 1
+            Next
+            Return TempArray
+        Else
+            Dim TempArray(Owner.ListFiles.SelectedItems.Count - 1) As String
+            For Each Item As ListViewItem In Owner.ListFiles.SelectedItems
+                TempArray(I) = Item.Text
+                I += 1
+            Next
+            Return TempArray
+        End If
+    End Function
+
+    Friend Sub RegularChange(ByRef Owner As FormMain)
+        Dim NewNames() As String = GetNewNames(Owner)
+        ' Any repeated new name stops the whole run before anything is moved.
+        For I As Integer = 0 To NewNames.Count - 2
+            For J As Integer = I + 1 To NewNames.Count - 1
+                If NewNames(I) = NewNames(J) Then
+                    MsgBox("修改的文件名有重复，请修改后再开始改名！", MsgBoxStyle.OkOnly, "文件名重复")
+                    Exit Sub
+                End If
+            Next
+        Next
+
+        If MsgBox("即将开始改名，确认开始吗？", MsgBoxStyle.YesNo, "开始改名") = MsgBoxResult.No Then
+            Exit Sub
+        End If
+
+        SetFormState(Owner, False)
+        ' Sorters are removed so the lists cannot reorder while the names are read; RegularChanged
+        ' puts them back.
+        Owner.ListFolder.ListViewItemSorter = Nothing
+        Owner.ListFiles.ListViewItemSorter = Nothing
+        Dim DOREGULAR As New DoRChange(AddressOf Do_RegularFileChange)
+        Dim DO_NEXT As New NameChanged(AddressOf RegularChanged)
+        DOREGULAR.BeginInvoke(Owner, GetOldNames(Owner), GetNewNames(Owner), Owner.RadioFile.Checked, DO_NEXT, Nothing, Nothing)
+    End Sub
+
+    Private Sub RegularChanged(ByRef Owner As FormMain)
+        Call SetFormState(Owner, True)
+        Owner.ListFolder.ListViewItemSorter = Owner.LSorter0
+        Owner.ListFiles.ListViewItemSorter = Owner.LSorter0
+        Owner.ButtonSaveChange.Enabled = False
+    End Sub
+
+    Private Sub Do_RegularFileChange(ByRef Owner As FormMain, ByRef OldNames() As String, ByRef NewNames() As String, ByVal IsFile As Boolean, ByVal CompleteCallBack As NameChanged)
+        ' The temporary folder sits at the root of the first item's drive, e.g. "C:\SlMoving0".
+        ' The number goes up until the name is free.
+        Dim TempFolder As String = Left(OldNames(0), 3) + "SlMoving"
+        Dim Index As Integer = 0
+        Do While Directory.Exists(TempFolder & Index.ToString)
+            Index += 1
+        Loop
+        Directory.CreateDirectory(TempFolder & Index.ToString)
+        TempFolder = TempFolder & Index.ToString + "\"
+
+        ' Every item is moved into the parent folder of the first item.
+        Dim ParentFolder As String = GetP(OldNames(0), "\") & "\"
+        If IsFile Then
+            ' All items first move to numbered temporary names, so a new name equal to another
+            ' item's old name (such as swapping two names) cannot collide.
+            For I As Integer = 0 To OldNames.Count - 1
+                File.Move(OldNames(I), TempFolder & I.ToString)
+                OldNames(I) = TempFolder & I.ToString
+            Next
+            For I As Integer = 0 To OldNames.Count - 1
+                File.Move(OldNames(I), ParentFolder & NewNames(I))
+            Next
+        Else
+            For I As Integer = 0 To OldNames.Count - 1
+                Directory.Move(OldNames(I), TempFolder & I.ToString)
+                OldNames(I) = TempFolder & I.ToString
+            Next
+            For I As Integer = 0 To OldNames.Count - 1
+                Directory.Move(OldNames(I), ParentFolder & NewNames(I))
+            Next
+        End If
+
+        ' The trailing "\" is dropped; the folder is empty by now, so it can be deleted.
+        Directory.Delete(Left(TempFolder, TempFolder.Count - 1))
+
+        ' The callback changes controls, so it is sent to the form's thread.
+        Owner.BeginInvoke(CompleteCallBack, Owner)
+    End Sub
+End Module

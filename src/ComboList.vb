@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Public Class ComboList
 
     Private ComboLines As ComboLinesCollection
-    Const ComboHeight As Integer = 20
+    Friend Const ComboHeight As Integer = 20
 
 #Region "事件参数"
     ''' <summary>

@@ -13,9 +13,43 @@ Module ModuleClassify
     Friend Classify_ReNameDate_Str() As String = {"最小日期", "最大日期"}
     Friend Classify_ReNameFileLength_Str() As String = {"最小大小", "最大大小"}
     Friend Classify_ReNameNameLength_Str() As String = {"最小长度", "最大长度"}
+    ''' <summary>
+    ''' Rule indices of ChooseTypeStr, as ChooseItemCommon runs them: index n is Choose n.
+    ''' </summary>
+    Friend Enum ChooseType
+        Intact_All = 0
+        Intact_Str = 1
+        Intact_Reg = 2
+        Extract_All = 3
+        Extract_No = 4
+        Extract_Reverse = 5
+        Extract_Str = 6
+        FileType = 7
+        FileAttribute = 8
+        Extract_Reg = 9
+        FileNameLength = 10
+        FileLength = 11
+        FileDateTime = 12
+    End Enum
+    ''' <summary>
+    ''' Part indices of the rename lists; -1 is typed text. Classify_ReName_Str: FileName, Extract_Str;
+    ''' Classify_ReNameDate_Str: FileDate, FileEndDate; Classify_ReNameFileLength_Str: FileSize,
+    ''' FileEndSize; Classify_ReNameNameLength_Str: Extract_All, Extract_No.
+    ''' </summary>
+    Friend Enum ReNameType
+        Intact_Str = -1
+        FileName = 0
+        Extract_Str = 1
+        FileDate = 0
+        FileEndDate = 1
+        FileSize = 0
+        FileEndSize = 1
+        Extract_All = 0
+        Extract_No = 1
+    End Enum
 #End Region
 #Region "代码"
-    Private Delegate Sub ClassifyRTAction(ByRef Owner As FormMain)
+    Friend Delegate Sub ClassifyRTAction(ByRef Owner As FormMain)
     ''' <summary>
     ''' Worker signatures use Object slots so each Classify_Single_* can be bound by position.
     ''' BeginInvoke adds trailing AsyncCallback and state parameters.
@@ -234,7 +268,7 @@ Module ModuleClassify
     ''' Undoes the setup in DoClassify: it re-enables the form and restores LSorter0 on both lists.
     ''' Workers post it to the UI thread through BeginInvoke.
     ''' </summary>
-    Private Sub CompleteClassifyAction(ByRef Owner As FormMain)
+    Friend Sub CompleteClassifyAction(ByRef Owner As FormMain)
         SetFormState(Owner, True)
         Owner.ListFolder.ListViewItemSorter = Owner.LSorter0
         Owner.ListFiles.ListViewItemSorter = Owner.LSorter0
@@ -261,45 +295,7 @@ Module ModuleClassify
             ' must be at least as long as the filter list.
             m = 0
             For Each Data0 As ChooseData In SelectData
-                Select Case Data0.Index
-                    Case ChooseType.Intact_All
-                        Next_Flag = True
-                    Case ChooseType.Intact_Str
-                        Next_Flag = Choose1(GetM(Selected, "\"), CType(Data0.Data, List(Of ChooseData())))
-                    Case ChooseType.Intact_Reg
-                        Next_Flag = Choose2(GetM(Selected, "\"), CType(Data0.Data, List(Of ChooseData())))
-                    Case ChooseType.Extract_All
-                        Next_Flag = Choose3(GetM(Selected, "\"), CType(Data0.Data, List(Of ChooseData())))
-                    Case ChooseType.Extract_No
-                        Next_Flag = Choose4(GetM(Selected, "\"), CType(Data0.Data, List(Of ChooseData())))
-                    Case ChooseType.Extract_Reverse
-                        Next_Flag = Choose5(GetM(Selected, "\"), CType(Data0.Data, List(Of ChooseData())))
-                    Case ChooseType.Extract_Str
-                        Next_Flag = Choose6(GetM(Selected, "\"), CType(Data0.Data, List(Of ChooseData())))
-                    Case ChooseType.FileType
-                        Next_Flag = Choose7(GetM(Selected, "\"), CType(Data0.Data, ChooseData()))
-                    Case ChooseType.FileAttribute
-                        Next_Flag = Choose8(GetM(Selected, "\"), CType(Data0.Data, ChooseData()))
-                    Case ChooseType.Extract_Reg
-                        ' A new Regex is built from the pattern for every item.
-                        Next_Flag = Choose9(GetM(Selected, "\"), New Regex(CStr(Data0.Data)))
-                    Case ChooseType.FileNameLength
-                        Next_Flag = Choose10(GetM(Selected, "\"), CType(Data0.Data, Decimal()))
-                    Case ChooseType.FileLength
-                        ' Size and date filters read the file system, so they get the full path;
-                        ' the other filters get GetM of it. Files and folders use separate checks.
-                        If IsFile Then
-                            Next_Flag = Choose11_File(Selected, CType(Data0.Data, Decimal()))
-                        Else
-                            Next_Flag = Choose11_Fold(Selected, CType(Data0.Data, Decimal()))
-                        End If
-                    Case ChooseType.FileDateTime
-                        If IsFile Then
-                            Next_Flag = Choose12_File(Selected, CType(Data0.Data, Date()))
-                        Else
-                            Next_Flag = Choose12_Fold(Selected, CType(Data0.Data, Date()))
-                        End If
-                End Select
+                Next_Flag = ChooseClassify(Data0, Selected, GetM(Selected, "\"), IsFile)
                 ' The first filter that passes decides the group, and Exit For stops the rest, so
                 ' an item lands in at most one group. Items that no filter passes stay out of the
                 ' tree and are never moved or copied.
@@ -331,6 +327,53 @@ Module ModuleClassify
         ' Posted back to the UI thread, whether the dialog was confirmed or cancelled.
         Owner.BeginInvoke(CompleteCallBack, Owner)
     End Sub
+    ''' <summary>
+    ''' Runs rule Data0.Index of ChooseTypeStr on one item: the name rules test Name, the size and
+    ''' date rules read Selected, a file or a folder as IsFile says.
+    ''' </summary>
+    Friend Function ChooseClassify(ByVal Data0 As ChooseData, ByVal Selected As String, ByVal Name As String, ByVal IsFile As Boolean) As Boolean
+        Dim Next_Flag As Boolean
+        Select Case Data0.Index
+            Case ChooseType.Intact_All
+                Next_Flag = True
+            Case ChooseType.Intact_Str
+                Next_Flag = Choose1(Name, CType(Data0.Data, List(Of ChooseData())))
+            Case ChooseType.Intact_Reg
+                Next_Flag = Choose2(Name, CType(Data0.Data, List(Of ChooseData())))
+            Case ChooseType.Extract_All
+                Next_Flag = Choose3(Name, CType(Data0.Data, List(Of ChooseData())))
+            Case ChooseType.Extract_No
+                Next_Flag = Choose4(Name, CType(Data0.Data, List(Of ChooseData())))
+            Case ChooseType.Extract_Reverse
+                Next_Flag = Choose5(Name, CType(Data0.Data, List(Of ChooseData())))
+            Case ChooseType.Extract_Str
+                Next_Flag = Choose6(Name, CType(Data0.Data, List(Of ChooseData())))
+            Case ChooseType.FileType
+                Next_Flag = Choose7(Name, CType(Data0.Data, ChooseData()))
+            Case ChooseType.FileAttribute
+                Next_Flag = Choose8(Name, CType(Data0.Data, ChooseData()))
+            Case ChooseType.Extract_Reg
+                ' A new Regex is built from the pattern for every item.
+                Next_Flag = Choose9(Name, New Regex(CStr(Data0.Data)))
+            Case ChooseType.FileNameLength
+                Next_Flag = Choose10(Name, CType(Data0.Data, Decimal()))
+            Case ChooseType.FileLength
+                ' Size and date filters read the file system, so they get the full path;
+                ' the other filters get Name. Files and folders use separate checks.
+                If IsFile Then
+                    Next_Flag = Choose11_File(Selected, CType(Data0.Data, Decimal()))
+                Else
+                    Next_Flag = Choose11_Fold(Selected, CType(Data0.Data, Decimal()))
+                End If
+            Case ChooseType.FileDateTime
+                If IsFile Then
+                    Next_Flag = Choose12_File(Selected, CType(Data0.Data, Date()))
+                Else
+                    Next_Flag = Choose12_Fold(Selected, CType(Data0.Data, Date()))
+                End If
+        End Select
+        Return Next_Flag
+    End Function
     Private Sub Classify_Single_1(ByRef Owner As FormMain,
                                   ByVal FileNames() As String,
                                   ByVal ExtractData() As ChooseData,
@@ -810,7 +853,7 @@ Module ModuleClassify
     ''' Root\Text. A False result from any level is returned at once, so no further items are
     ''' processed.
     ''' </summary>
-    Private Function DoClassifyEX(ByRef Node As TreeNode, ByVal Root As String, ByVal IsFile As Boolean, ByVal IsMove As Boolean, _
+    Friend Function DoClassifyEX(ByRef Node As TreeNode, ByVal Root As String, ByVal IsFile As Boolean, ByVal IsMove As Boolean, _
                                   Optional ByVal Contin As Boolean = False) As Boolean
         Dim rpath As String
         ' OKAll is module-level and shared by the recursion. Only the top call (Contin False)
@@ -886,7 +929,7 @@ Module ModuleClassify
     ''' three handled add nothing, and an empty array gives an empty name. For example, parts new_
     ''' and FileName with MName a.txt give new_a.txt.
     ''' </summary>
-    Private Function ReName_Classify(ByRef ReNameData() As ChooseData, ByRef MName As String) As String
+    Friend Function ReName_Classify(ByRef ReNameData() As ChooseData, ByRef MName As String) As String
         Dim ReNameString As String
         Dim m As Integer
         ReNameString = ""

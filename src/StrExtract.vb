@@ -8,9 +8,9 @@ Friend Class StrExtract
         For Cou = 0 To 1
             Select Case ExtractInf(Cou).Index
                 Case 2 ' Object
-                    MathFunction(Cou) = New CodeBlocks(ExtractInf(Cou).Data)
+                    MathFunction(Cou) = New CodeBlocks(ExtractInf(Cou).Data, 0)
                 Case 4, 6
-                    MathFunction(Cou) = New CodeBlocks(ExtractInf(Cou).Data(1))
+                    MathFunction(Cou) = New CodeBlocks(ExtractInf(Cou).Data(1), 0)
             End Select
         Next
 

@@ -14,6 +14,7 @@ Module Function1
     ''' </summary>
     Friend Function GetP(ByVal Ming As String, Optional ByVal G As String = "\") As String
         Dim P As Integer = InStrRev(Ming, G)
+        If G = "\" Then P = Math.Max(P, InStrRev(Ming, IO.Path.DirectorySeparatorChar))
         If P = 0 Then Return Ming
         Return Left(Ming, P - 1)
     End Function
@@ -23,6 +24,7 @@ Module Function1
     ''' gives "b.txt".
     ''' </summary>
     Friend Function GetM(ByVal Ming As String, Optional ByVal G As String = "\") As String
+        If G = "\" Then Ming = Ming.Replace(IO.Path.DirectorySeparatorChar, "\"c)
         Dim TempArray() As String = Split(Ming, G)
         If TempArray.Count = 1 Then Return ""
         Return TempArray(TempArray.Count - 1)

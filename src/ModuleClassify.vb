@@ -158,9 +158,9 @@ Module ModuleClassify
                             ' Runs the worker on a thread-pool thread. The two trailing Nothing
                             ' arguments are BeginInvoke's own AsyncCallback and state; completion
                             ' is signalled through crtcallback instead. IsMove is true only when
-                            ' ComboExtractAction index 0 is selected; otherwise items are copied.
+                            ' ComboClassifyAction index 0 is selected; otherwise items are copied.
                             crtaction.BeginInvoke(Owner, GetFileNames(Owner), Exdata, Rdata1, Rdata2, .RadioFile.Checked,
-                                              .ComboExtractAction.SelectedIndex = 0, crtcallback, Nothing,
+                                              .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
 
                         Case 1
@@ -177,7 +177,7 @@ Module ModuleClassify
                                 End Select
                             Next
                             crtaction.BeginInvoke(Owner, GetFileNames(Owner), .ComboClassifyType2.Tag.Data, Exdata, .RadioFile.Checked,
-                                              .ComboExtractAction.SelectedIndex = 0, crtcallback, Nothing,
+                                              .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
 
                         Case 2
@@ -204,7 +204,7 @@ Module ModuleClassify
                             Next
                             crtaction.BeginInvoke(Owner, GetFileNames(Owner), CType(.ComboListClassify.Lines(0)(0), ComboBox).SelectedIndex, ExData, RData, 10 - CType(.ComboListClassify.Lines(0)(1), ComboBox).SelectedIndex,
                                               .RadioFile.Checked,
-                                              .ComboExtractAction.SelectedIndex = 0, crtcallback, Nothing,
+                                              .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
                         Case 3
                             ' This binds to ClassifyWorkType2 by position. Its ExtractData,
@@ -231,7 +231,7 @@ Module ModuleClassify
                             Next
                             crtaction.BeginInvoke(Owner, GetFileNames(Owner), ExData, RData, 10 - CType(.ComboListClassify.Lines(0)(0), ComboBox).SelectedIndex,
                                               .RadioFile.Checked,
-                                              .ComboExtractAction.SelectedIndex = 0, crtcallback, Nothing,
+                                              .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
                         Case 4
                             ' Bound by position, like size grouping: the third to fifth slots
@@ -257,7 +257,7 @@ Module ModuleClassify
                             Next
                             crtaction.BeginInvoke(Owner, GetFileNames(Owner), ExData, RData, 10 - CType(.ComboListClassify.Lines(0)(0), ComboBox).SelectedIndex,
                                               .RadioFile.Checked,
-                                              .ComboExtractAction.SelectedIndex = 0, crtcallback, Nothing,
+                                              .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
                     End Select
             End Select

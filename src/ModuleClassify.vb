@@ -316,8 +316,7 @@ Module ModuleClassify
                 m += 1
             Next
         Next
-        Dim Inf As New FormClassifyInf(RootNode)
-        If Not Inf.ShowDialog = DialogResult.Cancel Then
+        If Not ShowOnOwner(Owner, Function() New FormClassifyInf(RootNode)) = DialogResult.Cancel Then
             If FileNames.Count > 0 Then
                 ' The destination root comes from FileNames(0) only. The Count check skips the
                 ' transfer when nothing was selected.
@@ -401,8 +400,7 @@ Module ModuleClassify
                 RootNode.Nodes(Dic(n)).Nodes.Add(cfold).Tag = Selected
             End If
         Next
-        Dim Inf As New FormClassifyInf(RootNode)
-        If Not Inf.ShowDialog = DialogResult.Cancel Then
+        If Not ShowOnOwner(Owner, Function() New FormClassifyInf(RootNode)) = DialogResult.Cancel Then
             If FileNames.Count > 0 Then
                 Call DoClassifyEX(RootNode, GetP(FileNames(0), "\"), IsFile, IsMove)
             End If
@@ -594,8 +592,7 @@ Module ModuleClassify
             m += LevelDate(n)
             n += 1
         Next
-        Dim Inf As New FormClassifyInf(RootNode)
-        If Not Inf.ShowDialog = DialogResult.Cancel Then
+        If Not ShowOnOwner(Owner, Function() New FormClassifyInf(RootNode)) = DialogResult.Cancel Then
             If FileNames.Count > 0 Then
                 Call DoClassifyEX(RootNode, GetP(FileNames(0), "\"), IsFile, IsMove)
             End If
@@ -711,8 +708,7 @@ Module ModuleClassify
             m += LevelDate(n)
             n += 1
         Next
-        Dim Inf As New FormClassifyInf(RootNode)
-        If Not Inf.ShowDialog = DialogResult.Cancel Then
+        If Not ShowOnOwner(Owner, Function() New FormClassifyInf(RootNode)) = DialogResult.Cancel Then
             If FileNames.Count > 0 Then
                 Call DoClassifyEX(RootNode, GetP(FileNames(0), "\"), IsFile, IsMove)
             End If
@@ -802,8 +798,7 @@ Module ModuleClassify
             m += LevelDate(n)
             n += 1
         Next
-        Dim Inf As New FormClassifyInf(RootNode)
-        If Not Inf.ShowDialog = DialogResult.Cancel Then
+        If Not ShowOnOwner(Owner, Function() New FormClassifyInf(RootNode)) = DialogResult.Cancel Then
             If FileNames.Count > 0 Then
                 Call DoClassifyEX(RootNode, GetP(FileNames(0), "\"), IsFile, IsMove)
             End If
@@ -845,6 +840,14 @@ Module ModuleClassify
         Next
         Owner.BeginInvoke(CompleteCallBack, Owner)
     End Sub
+
+    ''' <summary>
+    ''' Makes and shows a dialog on the thread of Owner, where Mono's X11 driver has to run it (a
+    ''' tree made on a worker waits there for ever), and hands its result back to the worker.
+    ''' </summary>
+    Friend Function ShowOnOwner(ByVal Owner As FormMain, ByVal MakeDialog As Func(Of Form)) As DialogResult
+        Return CType(Owner.Invoke(New Func(Of DialogResult)(Function() MakeDialog().ShowDialog)), DialogResult)
+    End Function
 
     Dim OKAll As Boolean
     ''' <summary>

@@ -82,6 +82,35 @@ Friend Module Ui
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Answers the next dialog of type T that Match accepts: once it shows, Act runs on its own
+    ''' thread and the dialog closes, unless Act closed it.
+    ''' </summary>
+    Friend Sub OnDialog(Of T As Form)(ByVal Act As Action(Of T), Optional ByVal Match As Func(Of T, Boolean) = Nothing)
+        Dim Tick As New Windows.Forms.Timer With {.Interval = 20}
+        AddHandler Tick.Tick,
+            Sub()
+                Dim Found As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (Match Is Nothing OrElse Match(f)))
+                If Found Is Nothing Then Return
+                Tick.Dispose()
+                Found.BeginInvoke(Sub()
+                                      Act(Found)
+                                      If Found.Visible Then Found.Close()
+                                  End Sub)
+            End Sub
+        Tick.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next message box (MsgBox) with Answer; Text gets what it said.
+    ''' </summary>
+    Friend Sub OnMessage(ByVal Answer As DialogResult, Optional ByVal Said As List(Of String) = Nothing)
+        OnDialog(Of Form)(Sub(f)
+                              If Said IsNot Nothing Then Said.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & f.Text)
+                              f.DialogResult = Answer
+                          End Sub, Function(f) f.GetType.Name = "MessageBoxForm")
+    End Sub
+
     Friend Function Names(ByVal List As ListView) As String()
         Return List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(s) s, StringComparer.Ordinal).ToArray
     End Function

@@ -142,4 +142,149 @@ Public Class JobTests
         Assert.Equal(2, CType(Clipboard.GetDataObject.GetData("Preferred DropEffect"), MemoryStream).ReadByte)
         Main.Close()
     End Sub
+
+    <Fact>
+    Public Sub EditARuleLineFromItsMenu()
+        Dim Main As FormMain = Open(MakeFolder("a.txt"))
+        Dim Rules As ComboList = Main.ComboListCommon
+        Dim Menu As Action(Of Integer, ToolStripItem) =
+            Sub(Box, Item)
+                Raise(Rules.Lines(1)(Box), "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0))
+                Assert.True(Rules.ContextComboEdit.Visible)
+                Item.PerformClick()
+                Rules.ContextComboEdit.Close()
+            End Sub
+        Menu(0, Rules.向右添加一项RToolStripMenuItem)
+        Assert.Equal({"文件名", "", "扩展名"}, Enumerable.Range(0, 3).Select(Function(i) Rules.Lines(1)(i).Text))
+        Menu(0, Rules.向左添加一项LToolStripMenuItem)
+        Assert.Equal("", Rules.Lines(1)(0).Text)
+        Assert.True(Rules.Lines(1)(0).Right < Rules.Lines(1)(1).Left)
+        For i As Integer = 1 To 4
+            Menu(0, Rules.删除项DToolStripMenuItem)
+        Next
+        Assert.Equal("扩展名", Rules.Lines(1)(0).Text)
+        Assert.Equal(1, Rules.Lines(1).ComboCount)
+        Menu(0, Rules.向下添加一列DToolStripMenuItem)
+        Assert.Equal(3, Rules.Lines.Count)
+        Assert.True(Rules.Lines(2).ComboCount = 0 AndAlso Rules.Lines(1)(0).Top > Rules.Lines(0)(0).Top)
+        Menu(0, Rules.删除列KToolStripMenuItem)
+        Assert.Equal(2, Rules.Lines.Count)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TickByARuleOnAPartOfTheName()
+        Dim Main As FormMain = Open(MakeFolder("汉字.txt", "ab.log", "x汉.log"))
+        Dim Rule As ComboList = Main.ComboListCommon
+        Rule.Lines(0)(0).SelectedIndex = 2
+        OnDialog(Of FormIncludeChoose)(Sub(f) f.ComboListChoose.Lines(0)(0).Text = "log")
+        Rule.Lines(0)(1).SelectedIndex = 1
+        Run(Main, Main.LinkChooseCommon)
+        Assert.Equal({"ab.log", "x汉.log"}, Ticked(Main))
+        Rule.Lines(0)(0).SelectedIndex = 1
+        OnDialog(Of FormIncludeChoose)(Sub(f) f.ComboListChoose.Lines(0)(0).SelectedIndex = 0)
+        Rule.Lines(0)(1).SelectedIndex = 0
+        Rule.Lines(0)(1).SelectedIndex = 1
+        Run(Main, Main.LinkChooseCommon)
+        Assert.Equal({"x汉.log"}, Ticked(Main))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PreviewNewNamesThenSaveThem()
+        Dim Folder As String = MakeFolder("a.txt", "b.txt")
+        Dim Main As FormMain = Open(Folder)
+        Dim Name As ComboLine = Main.ComboListCommon.Lines(1)
+        OnDialog(Of FormStartIndex)(Sub(f)
+                                        f.UpDownNum.Value = 5
+                                        f.UpDownFill.Value = 3
+                                        f.OK_Button.PerformClick()
+                                    End Sub)
+        Name(0).SelectedIndex = 2
+        Run(Main, Main.LinkChangeCommon)
+        Assert.Equal({"005.txt", "006.txt"}, Names(Main.ListFiles))
+        OnMessage(DialogResult.Yes)
+        Main.ButtonSaveChange.PerformClick()
+        WaitIdle(Main)
+        Assert.Equal({"005.txt", "006.txt"}, Files(Folder))
+        Click(Main.LinkAll)
+        Type(Name(0), "same")
+        Run(Main, Main.LinkChangeCommon)
+        Dim Said As New List(Of String)
+        OnMessage(DialogResult.OK, Said)
+        Main.ButtonSaveChange.PerformClick()
+        Assert.Contains("重复", Said.Single)
+        Assert.Equal({"005.txt", "006.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceDigitsByAFormulaThenSave()
+        Dim Folder As String = MakeFolder("a1b2.txt")
+        Dim Main As FormMain = Open(Folder)
+        Dim Rule As ComboList = Main.ComboListReplace
+        Pick(Rule.Lines(0)(1), 2)
+        OnDialog(Of FormMath)(Sub(f)
+                                  f.TextFormula.Text = "x*2+1"
+                                  f.ButtonOK.PerformClick()
+                              End Sub)
+        Pick(Rule.Lines(1)(0), 1)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal({"a3b5.txt"}, Names(Main.ListFiles))
+        OnMessage(DialogResult.Yes)
+        Main.ButtonSaveChange.PerformClick()
+        WaitIdle(Main)
+        Assert.Equal({"a3b5.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExtractFilesOfALevelIntoTheFolder()
+        Dim Folder As String = MakeFolder("top/a.txt", "top/in/b.txt", "top/in/c.log", "top/in/deep/d.txt")
+        Dim Main As FormMain = Open(Folder)
+        Main.RadioFolder.Checked = True
+        WaitIdle(Main)
+        OnDialog(Of FormFloorPos)(Sub(f) f.UpDownNum.Value = 2)
+        Main.ComboExtractRange.SelectedIndex = 1
+        Main.ComboExtractChoose1.SelectedIndex = 2
+        OnDialog(Of FormIncludeChoose)(Sub(f) f.ComboListChoose.Lines(0)(0).Text = "txt")
+        Main.ComboExtractChoose2.SelectedIndex = 1
+        Type(Main.ComboListExtract.Lines(0).InsertCombo(0, -1), "new_")
+        Run(Main, Main.LinkExtractTo)
+        Assert.Equal({"new_b.txt", "top", "top/a.txt", "top/in", "top/in/c.log", "top/in/deep", "top/in/deep/d.txt"}, Files(Folder))
+        Main.ComboExtractAction.SelectedIndex = 1
+        Type(Main.LimitComboExtractTo, Path.Combine(Folder, "top"))
+        OnDialog(Of FormFloorFromTo)(Sub(f) f.UpDownTo.Value = 3)
+        Main.ComboExtractRange.SelectedIndex = 4
+        Main.ComboExtractChoose2.SelectedIndex = 0
+        Main.ListFiles.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "top").Checked = True
+        Run(Main, Main.LinkExtractTo)
+        Assert.Contains("top/new_d.txt", Files(Folder))
+        Assert.Contains("top/new_a.txt", Files(Folder))
+        Assert.Contains("top/in/deep/d.txt", Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClassifyCopiesIntoGroupsAfterThePreview()
+        Dim Folder As String = MakeFolder("a1.txt", "b2.txt", "c.log")
+        Dim Main As FormMain = Open(Folder)
+        Dim Rule As ComboList = Main.ComboListClassify
+        Main.ComboClassifyAction.SelectedIndex = 1
+        OnDialog(Of FormRegex)(Sub(f)
+                                   f.TextRegex.Text = "txt$"
+                                   f.ButtonOK.PerformClick()
+                               End Sub)
+        Rule.Lines(0)(0).SelectedIndex = 9
+        Rule.Lines(1)(0).Text = "texts"
+        Dim Preview As String = Nothing
+        OnDialog(Of FormClassifyInf)(Sub(f)
+                                         Preview = f.LabelFileCount.Text
+                                         f.ButtonOK.PerformClick()
+                                     End Sub)
+        Run(Main, Main.LinkClassify)
+        Assert.Equal("2", Preview)
+        Assert.Equal({"a1.txt", "b2.txt", "c.log", "texts", "texts/a1.txt", "texts/b2.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
 End Class

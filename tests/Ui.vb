@@ -58,6 +58,30 @@ Friend Module Ui
         Info.Invoke(Target, {e})
     End Sub
 
+    ''' <summary>
+    ''' Picks an entry of a drop-down as a user does: the index changes, then the list closes.
+    ''' </summary>
+    Friend Sub Pick(ByVal Box As ComboBox, ByVal Index As Integer)
+        Box.SelectedIndex = Index
+        Raise(Box, "OnDropDownClosed", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Types Text over a box, which leaves no entry picked.
+    ''' </summary>
+    Friend Sub Type(ByVal Box As ComboBox, ByVal Text As String)
+        Box.SelectedIndex = -1
+        Box.Text = Text
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a link of the main window and waits until the task it starts has given the form back.
+    ''' </summary>
+    Friend Sub Run(ByVal Main As FormMain, ByVal Link As LinkLabel)
+        Click(Link)
+        WaitIdle(Main)
+    End Sub
+
     Friend Sub Click(ByVal Link As LinkLabel)
         Raise(Link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Link.Links(0)))
     End Sub
@@ -110,6 +134,10 @@ Friend Module Ui
                               f.DialogResult = Answer
                           End Sub, Function(f) f.GetType.Name = "MessageBoxForm")
     End Sub
+
+    Friend Function Files(ByVal Folder As String) As String()
+        Return Directory.GetFileSystemEntries(Folder, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(Folder.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray
+    End Function
 
     Friend Function Names(ByVal List As ListView) As String()
         Return List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(s) s, StringComparer.Ordinal).ToArray

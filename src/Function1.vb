@@ -111,7 +111,7 @@ Module Function1
         End If
     End Function
 
-    Friend Function ExchangeLetterLit(ByVal OData As Char) As String
+    Friend Function ExchangeLetterBig(ByVal OData As Char) As String
         ' The 32 gap between cases turns 'a' (97) into 'A' (65).
         If IsMatch(OData, "a"c, "z"c) Then
             Return Chr(Asc(OData) - 32)
@@ -120,7 +120,7 @@ Module Function1
         End If
     End Function
 
-    Friend Function ExchangeLetterBig(ByVal OData As Char) As String
+    Friend Function ExchangeLetterLit(ByVal OData As Char) As String
         If IsMatch(OData, "A"c, "Z"c) Then
             Return Chr(Asc(OData) + 32)
         Else

@@ -1021,6 +1021,8 @@ EndOr:
                             Select Case FmtData(j).SelectIndex
                                 Case 0
                                     AfterFile(i) &= trstr
+                                Case 1
+                                    AfterFile(i) &= StrConv(trstr, VbStrConv.SimplifiedChinese)
                                 Case 2
                                     AfterFile(i) &= StrConv(trstr, VbStrConv.TraditionalChinese)
                                 Case 3
@@ -1282,6 +1284,8 @@ CheckEnd:
                             Select Case FmtData(j).SelectIndex
                                 Case 0
                                     AfterFile(i) &= trstr
+                                Case 1
+                                    AfterFile(i) &= StrConv(trstr, VbStrConv.SimplifiedChinese)
                                 Case 2
                                     AfterFile(i) &= StrConv(trstr, VbStrConv.TraditionalChinese)
                                 Case 3

@@ -71,7 +71,6 @@ Partial Class FormComplement
         '
         'ButtonOk
         '
-        Me.ButtonOk.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.ButtonOk.Location = New System.Drawing.Point(200, 10)
         Me.ButtonOk.Name = "ButtonOk"
         Me.ButtonOk.Size = New System.Drawing.Size(75, 23)

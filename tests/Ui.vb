@@ -126,11 +126,11 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' Answers the next message box (MsgBox) with Answer; Text gets what it said.
+    ''' Answers the next message box (MsgBox) with Answer; Said gets its caption and text.
     ''' </summary>
     Friend Sub OnMessage(ByVal Answer As DialogResult, Optional ByVal Said As List(Of String) = Nothing)
         OnDialog(Of Form)(Sub(f)
-                              If Said IsNot Nothing Then Said.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & f.Text)
+                              If Said IsNot Nothing Then Said.Add(f.Text & " " & String.Join(" ", f.GetType.GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) x.GetValue(f))))
                               f.DialogResult = Answer
                           End Sub, Function(f) f.GetType.Name = "MessageBoxForm")
     End Sub

@@ -1,0 +1,298 @@
+''' <summary>
+''' The rules, branches and error paths that the jobs rest on, each through the dialog or the part
+''' of the program that uses it.
+''' </summary>
+Public Class RuleTests
+    ''' <summary>
+    ''' Sets the tick rule of 通配修改 to Rule on part Part, answering its dialog with Act, and ticks.
+    ''' </summary>
+    Private Shared Function TickBy(Of T As Form)(ByVal Main As FormMain, ByVal Part As Integer, ByVal Rule As Integer, ByVal Act As Action(Of T)) As String()
+        Dim Line As ComboLine = Main.ComboListCommon.Lines(0)
+        Line(0).SelectedIndex = Part
+        Line(1).SelectedIndex = 0
+        OnDialog(Act)
+        Line(1).SelectedIndex = Rule
+        WaitFor(Function() Line(1).Tag IsNot Nothing AndAlso Application.OpenForms.OfType(Of T).Count = 0)
+        Click(Main.LinkAll)
+        Run(Main, Main.LinkChooseCommon)
+        Return Ticked(Main)
+    End Function
+
+    <Fact>
+    Public Sub LetterAndNumberRangesTickAndAreKept()
+        Dim Main As FormMain = Open(MakeFolder("a1.txt", "b22.txt", "x9.txt"))
+        OnDialog(Of FormScopeLetter)(Sub(f)
+                                         f.ComboFrom.SelectedItem = "b"c
+                                         f.ComboTo.SelectedItem = "c"c
+                                     End Sub)
+        Assert.Equal({"b22.txt"}, TickBy(Of FormIncludeChoose)(Main, 1, 1, Sub(f) f.ComboListChoose.Lines(0)(0).SelectedIndex = 3))
+        Dim Kept As String = Nothing
+        OnDialog(Of FormIncludeChoose)(Sub(f) Kept = f.ComboListChoose.Lines(0)(0).Text)
+        Main.ComboListCommon.Lines(0)(1).SelectedIndex = 0
+        Main.ComboListCommon.Lines(0)(1).SelectedIndex = 1
+        Assert.Equal("字母（b到c）", Kept)
+        OnDialog(Of FormScopeNum)(Sub(f)
+                                      f.UpDownFrom.Value = 20
+                                      f.UpDownTo.Value = 30
+                                  End Sub)
+        Assert.Equal({"b22.txt"}, TickBy(Of FormIncludeChoose)(Main, 1, 3, Sub(f) f.ComboListChoose.Lines(0)(0).SelectedIndex = 4))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SizeAndDateRulesReadTheDisk()
+        Dim Folder As String = MakeFolder("a.txt", "bbbbb.txt", "cccccccccc.txt")
+        File.SetLastWriteTime(Path.Combine(Folder, "a.txt"), New Date(2001, 5, 1))
+        Dim Main As FormMain = Open(Folder)
+        Assert.Equal({"bbbbb.txt"}, TickBy(Of FormScopeFileLength)(Main, 0, 11, Sub(f)
+                                                                                     f.UpDownFrom.Value = 6
+                                                                                     f.UpDownTo.Value = 9
+                                                                                 End Sub))
+        Assert.Equal({"a.txt"}, TickBy(Of FormScopeDate)(Main, 0, 12, Sub(f)
+                                                                          f.ComboType.SelectedIndex = 1
+                                                                          f.DateFrom.Value = New Date(2001, 1, 1)
+                                                                          f.DateTo.Value = New Date(2001, 5, 1)
+                                                                      End Sub))
+        Dim Kept As Integer
+        OnDialog(Of FormScopeDate)(Sub(f) Kept = f.ComboType.SelectedIndex)
+        Main.ComboListCommon.Lines(0)(1).SelectedIndex = 0
+        Main.ComboListCommon.Lines(0)(1).SelectedIndex = 12
+        Assert.Equal(1, Kept)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormatRuleTakesANumberRangeFromItsDialog()
+        Dim Main As FormMain = Open(MakeFolder("b22.txt", "a1.txt", "bb22.txt", "c25x.txt"))
+        OnDialog(Of FormScopeNum)(Sub(f) f.UpDownFrom.Value = 10)
+        Dim Ticks As String() = TickBy(Of FormFormat)(Main, 1, 8, Sub(f)
+                                                                      Pick(f.ComboListFormat.Lines(0)(0), 1)
+                                                                      Pick(f.ComboListFormat.Lines(0).AddCombo(-1), 4)
+                                                                  End Sub)
+        Assert.Equal({"b22.txt"}, Ticks)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub IncludeDialogAddsAndRemovesLinesButKeepsOne()
+        Dim Main As FormMain = Open(MakeFolder("a.txt"))
+        Dim Counts As New List(Of Integer)
+        OnDialog(Of FormIncludeChoose)(
+            Sub(f)
+                Dim Lines As ComboLinesCollection = f.ComboListChoose.Lines
+                Lines(0)(0).SelectedIndex = 0
+                f.ComboListChoose.Controls.OfType(Of Button).First(Function(b) b.Text = "+").PerformClick()
+                Counts.Add(Lines.Count)
+                Lines(1)(0).SelectedIndex = 2
+                For Each Minus As Button In f.ComboListChoose.Controls.OfType(Of Button).Where(Function(b) b.Text = "-").ToArray
+                    Minus.PerformClick()
+                Next
+                Counts.Add(Lines.Count)
+                Lines(0).RemoveCombo(0)
+                Counts.Add(Lines(0).ComboCount)
+            End Sub)
+        Main.ComboListCommon.Lines(0)(1).SelectedIndex = 1
+        Assert.Equal({2, 1, 1}, Counts)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceLettersAndChineseWithTheirConversions()
+        Dim Main As FormMain = Open(MakeFolder("aB汉.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Rule.Lines(0)(0).SelectedIndex = 1
+        Pick(Rule.Lines(0)(1), 1)
+        Dim Cases As New List(Of String)
+        For Each Kind As Integer In {1, 2, 3}
+            Pick(Rule.Lines(1)(0), Kind)
+            Run(Main, Main.LinkReplaceReplace)
+            Cases.Add(Main.ListFiles.Items(0).Text)
+        Next
+        Pick(Rule.Lines(0)(1), 0)
+        Pick(Rule.Lines(1)(0), 2)
+        Run(Main, Main.LinkReplaceReplace)
+        Cases.Add(Main.ListFiles.Items(0).Text)
+        Pick(Rule.Lines(1)(0), 3)
+        Run(Main, Main.LinkReplaceReplace)
+        Cases.Add(Main.ListFiles.Items(0).Text)
+        Assert.Equal({"AB汉.txt", "ab汉.txt", "AB汉.txt", "AB漢.txt", "AB汉.txt"}, Cases)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceInsideLetterAndNumberRanges()
+        Dim Main As FormMain = Open(MakeFolder("abcd5x22y40.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Rule.Lines(0)(0).SelectedIndex = 1
+        OnDialog(Of FormScopeLetter)(Sub(f)
+                                         f.ComboFrom.SelectedItem = "b"c
+                                         f.ComboTo.SelectedItem = "c"c
+                                     End Sub)
+        Pick(Rule.Lines(0)(1), 3)
+        Pick(Rule.Lines(1)(0), 1)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal("aBCd5x22y40.txt", Main.ListFiles.Items(0).Text)
+        OnDialog(Of FormScopeNum)(Sub(f)
+                                      f.UpDownFrom.Value = 10
+                                      f.UpDownTo.Value = 30
+                                  End Sub)
+        Pick(Rule.Lines(0)(1), 4)
+        OnDialog(Of FormComplement)(Sub(f)
+                                        f.UpDownLength.Value = 4
+                                        f.TextFillStr.Text = "0"
+                                        f.ButtonOk.PerformClick()
+                                    End Sub)
+        Pick(Rule.Lines(1)(0), 2)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal("aBCd5x0022y40.txt", Main.ListFiles.Items(0).Text)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormatReplaceRebuildsTheMatchedPart()
+        Dim Main As FormMain = Open(MakeFolder("x漢7.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Rule.Lines(0)(0).SelectedIndex = 1
+        Pick(Rule.Lines(0)(1), 5)
+        Pick(Rule.Lines(1)(0), 0)
+        Rule.Lines(1).AddCombo(-1)
+        Pick(Rule.Lines(1)(1), 2)
+        Pick(Rule.Lines(2)(0), 5)
+        Type(Rule.Lines(2).AddCombo(-1), "-")
+        OnDialog(Of FormComplement)(Sub(f)
+                                        f.TextFillStr.Text = "0"
+                                        f.ButtonOk.PerformClick()
+                                    End Sub)
+        Pick(Rule.Lines(2).AddCombo(-1), 1)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal("x7-汉.txt", Main.ListFiles.Items(0).Text)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AWrongFormulaShowsTheCompilersMessage()
+        Dim Main As FormMain = Open(MakeFolder("a1.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Pick(Rule.Lines(0)(1), 2)
+        Dim Said As New List(Of String)
+        OnDialog(Of FormMath)(Sub(f)
+                                  f.TextFormula.Text = "y*2"
+                                  OnMessage(DialogResult.Yes, Said)
+                                  f.ButtonOK.PerformClick()
+                              End Sub)
+        Pick(Rule.Lines(1)(0), 1)
+        Assert.Contains("'y' is not declared", Said.Single)
+        Assert.Equal(0, Rule.Lines(1)(0).SelectedIndex)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CharacterRangeCutsTheNameByAFormula()
+        Dim Range As ChooseData() = {New ChooseData With {.Index = 0, .Data = 2},
+                                     New ChooseData With {.Index = 4, .Data = New Object() {New ChooseData With {.Index = -1, .Data = "."}, "x-1"}}}
+        Dim Extract As New StrExtract(Range)
+        Assert.Equal("bc", Extract.DoExtractStr("abc.txt"))
+        Assert.Equal("", Extract.DoExtractStr("abc"))
+        Range(1) = New ChooseData With {.Index = 2, .Data = "x-4"}
+        Assert.Equal({2, 3}, New StrExtract(Range).GetExtractRange("abc.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub PathsAreCutAtEitherSeparator()
+        Assert.Equal({"/tmp/d", "a.txt"}, {GetP("/tmp/d/a.txt"), GetM("/tmp/d/a.txt")})
+        Assert.Equal({"C:\d", "a.txt"}, {GetP("C:\d\a.txt", "\"), GetM("C:\d\a.txt", "\")})
+        Assert.Equal({"a/b", "c"}, {GetP("a/b.c", "."), GetM("a/b.c", ".")})
+        Assert.Equal({"name", ""}, {GetP("name"), GetM("name")})
+    End Sub
+
+    <Fact>
+    Public Sub ExtractTakesFoldersOrEverythingOfALevel()
+        Dim Folder As String = MakeFolder("top/a.txt", "top/in/b.txt", "top/in/deep/c.txt")
+        Dim Main As FormMain = Open(Folder)
+        Main.RadioFolder.Checked = True
+        WaitIdle(Main)
+        Main.ComboExtractAction.SelectedIndex = 1
+        OnDialog(Of FormFloorPos)(Sub(f) f.UpDownNum.Value = 2)
+        Main.ComboExtractRange.SelectedIndex = 2
+        Run(Main, Main.LinkExtractTo)
+        Assert.Equal({"deep", "deep/c.txt"}, Files(Folder).Where(Function(f) Not f.StartsWith("top")))
+        Directory.Delete(Path.Combine(Folder, "deep"), True)
+        OnDialog(Of FormFloorPos)(Sub(f) f.UpDownNum.Value = 2)
+        Main.ComboExtractRange.SelectedIndex = 3
+        Run(Main, Main.LinkExtractTo)
+        Assert.Equal({"b.txt", "deep", "deep/c.txt"}, Files(Folder).Where(Function(f) Not f.StartsWith("top")))
+        Directory.Delete(Path.Combine(Folder, "deep"), True)
+        File.Delete(Path.Combine(Folder, "b.txt"))
+        Main.ComboExtractRange.SelectedIndex = 0
+        Run(Main, Main.LinkExtractTo)
+        Assert.Equal({"a.txt", "b.txt", "c.txt"}, Files(Folder).Where(Function(f) Not f.StartsWith("top")))
+        Dim Kept As Decimal
+        OnDialog(Of FormFloorPos)(Sub(f) Kept = f.UpDownNum.Value)
+        Main.ComboExtractRange.SelectedIndex = 3
+        Assert.Equal(2, Kept)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExtractAsksOnAClashAndCanStopOrGoOnForAll()
+        Dim Folder As String = MakeFolder("a.txt", "b.txt", "top/a.txt", "top/b.txt", "top/s/x.txt")
+        Dim Main As FormMain = Open(Folder)
+        Main.RadioFolder.Checked = True
+        WaitIdle(Main)
+        OnDialog(Of FormFloorPos)(Sub(f) f.UpDownNum.Value = 1)
+        Main.ComboExtractRange.SelectedIndex = 3
+        Dim Asked As Integer
+        OnDialog(Of FormIOError)(Sub(f)
+                                     Asked += 1
+                                     f.ButtonCancel.PerformClick()
+                                 End Sub)
+        Run(Main, Main.LinkExtractTo)
+        Assert.Contains("top/s/x.txt", Files(Folder))
+        OnDialog(Of FormIOError)(Sub(f)
+                                     Asked += 1
+                                     f.ButtonOkAll.PerformClick()
+                                 End Sub)
+        Run(Main, Main.LinkExtractTo)
+        Assert.Equal(2, Asked)
+        Assert.Equal({"a.txt", "b.txt", "s", "s/x.txt", "top", "top/a.txt", "top/b.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClassifyGoesOnForAllAfterAnError()
+        Dim Folder As String = MakeFolder("a.txt", "b.txt", "c.txt", "g/a.txt", "g/b.txt")
+        Dim Main As FormMain = Open(Folder)
+        Main.ComboClassifyAction.SelectedIndex = 1
+        Type(Main.ComboListClassify.Lines(1)(0), "g")
+        Dim Asked As Integer
+        OnDialog(Of FormClassifyInf)(Sub(f) f.ButtonOK.PerformClick())
+        OnDialog(Of FormIOError)(Sub(f)
+                                     Asked += 1
+                                     f.ButtonOkAll.PerformClick()
+                                 End Sub)
+        Run(Main, Main.LinkClassify)
+        Assert.Equal(1, Asked)
+        Assert.Contains("g/c.txt", Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SmartClassifyGroupsByNameLength()
+        Dim Folder As String = MakeFolder("a.txt", "ab.txt", "abc.txt", "abcd.txt", "abcdefghijklmnopqrstuvwxyzabcdef.txt")
+        Dim Main As FormMain = Open(Folder)
+        Main.ComboClassifyType2.SelectedIndex = 4
+        Dim Name As ComboLine = Main.ComboListClassify.Lines(1)
+        Name(0).SelectedIndex = 0
+        Type(Name.AddCombo(-1), "-")
+        Name.AddCombo(1)
+        Dim Groups As String() = Nothing
+        OnDialog(Of FormClassifyInf)(Sub(f)
+                                         Groups = f.TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray
+                                         f.ButtonOK.PerformClick()
+                                     End Sub)
+        Run(Main, Main.LinkClassify)
+        Assert.Equal({"5-8", "36-36"}, Groups)
+        Assert.Contains("5-8/abcd.txt", Files(Folder))
+        Main.Close()
+    End Sub
+End Class

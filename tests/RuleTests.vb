@@ -295,4 +295,69 @@ Public Class RuleTests
         Assert.Contains("5-8/abcd.txt", Files(Folder))
         Main.Close()
     End Sub
+
+    <Fact>
+    Public Sub SmartClassifyGroupsBySizeAndDate()
+        Dim Folder As String = MakeFolder("a.txt", "bb.txt", "ccc.txt", "dddd.txt", "abcdefghijklmnopqrstuvwxyzabcdef.txt")
+        Dim Day As Date = New Date(2001, 1, 1)
+        For Each Entry As String In Directory.GetFiles(Folder)
+            File.SetLastWriteTime(Entry, If(Entry.EndsWith("def.txt"), New Date(2010, 1, 1), Day))
+            Day = Day.AddDays(1)
+        Next
+        Dim Main As FormMain = Open(Folder)
+        Dim Groups As New List(Of String)
+        Dim Confirm As Action = Sub() OnDialog(Of FormClassifyInf)(Sub(f)
+                                                                        Groups.AddRange(f.TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                                                                        f.ButtonCancel.PerformClick()
+                                                                    End Sub)
+        Main.ComboClassifyType2.SelectedIndex = 3
+        Dim Name As ComboLine = Main.ComboListClassify.Lines(1)
+        Name(0).SelectedIndex = 0
+        Type(Name.AddCombo(-1), "-")
+        Name.AddCombo(1)
+        Confirm()
+        Run(Main, Main.LinkClassify)
+        Main.ComboClassifyType2.SelectedIndex = 2
+        Main.ComboListClassify.Lines(0)(0).SelectedIndex = 1
+        For Each Part As Integer In {0, 1}
+            OnDialog(Of FormChooseDateFormat)(Sub(f) f.TextFormat.Text = "yyyy")
+            Name.AddCombo(Part)
+        Next
+        Name.RemoveCombo(0)
+        Name.InsertCombo(1, -1).Text = "-"
+        Confirm()
+        Run(Main, Main.LinkClassify)
+        Assert.Equal({"5B-8B", "36B-36B", "2001-2001", "2010-2010"}, Groups)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClassifyByACharacterRange()
+        Dim Folder As String = MakeFolder("a1.txt", "a2.txt", "b1.txt")
+        Dim Main As FormMain = Open(Folder)
+        OnDialog(Of FormScopeStr)(Sub(f)
+                                      f.ComboTo.SelectedIndex = 0
+                                      f.UpDownTo.Value = 1
+                                  End Sub)
+        Main.ComboClassifyType2.SelectedIndex = 1
+        OnDialog(Of FormClassifyInf)(Sub(f) f.ButtonOK.PerformClick())
+        Run(Main, Main.LinkClassify)
+        Assert.Equal({"a", "a/a1.txt", "a/a2.txt", "b", "b/b1.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PreviewTakesTheDateOfTheChosenKind()
+        Dim Folder As String = MakeFolder("a.txt")
+        File.SetLastWriteTime(Path.Combine(Folder, "a.txt"), New Date(2001, 5, 1))
+        Dim Main As FormMain = Open(Folder)
+        OnDialog(Of FormChooseDateType)(Sub(f)
+                                            f.ComboType.SelectedIndex = 1
+                                            f.TextFormat.Text = "yyyyMM"
+                                        End Sub)
+        Main.ComboListCommon.Lines(1)(0).SelectedIndex = 3
+        Run(Main, Main.LinkChangeCommon)
+        Assert.Equal({"200105.txt"}, Names(Main.ListFiles))
+        Main.Close()
+    End Sub
 End Class

@@ -13,7 +13,7 @@ Module ModuleExtract
                                      ByVal Level As Object,
                                      ByVal PartIndex As Integer,
                                      ByVal PartData As Object,
-                                     ByVal ChooseData As ChooseData,
+                                     ByVal Rule As ChooseData,
                                      ByVal ReNameData() As ChooseData,
                                      ByVal Target As String,
                                      ByVal IsMove As Boolean,

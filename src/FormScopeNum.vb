@@ -1,35 +1,20 @@
 ''' <summary>
-''' Stores a number range, Decimal() {From, To}, in the calling combo's Tag and shows it in the
-''' calling item's text.
+''' A number range, Decimal() {From, To}, kept in the calling combo's Tag as FormScopeStrLength
+''' keeps its pair, and shown in the calling item's text.
 ''' </summary>
 Public Class FormScopeNum
+    Inherits FormScopeStrLength
     Private CallCom As ComboBox
 
     Public Sub New(ByRef CallCombo As ComboBox)
-        ' 此调用是设计器所必需的。
-        InitializeComponent()
-
-        ' 在 InitializeComponent() 调用之后添加任何初始化。
+        MyBase.New(CallCombo)
         CallCom = CallCombo
-    End Sub
-
-    Private Sub FormScopeNum_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If CallCom.Tag Is Nothing Then Exit Sub
-        If CallCom.Tag.Index = CallCom.SelectedIndex Then
-            Dim TagData As Decimal() = CallCom.Tag.Data
-            Me.UpDownFrom.Value = TagData(0)
-            Me.UpDownTo.Value = TagData(1)
-        End If
+        Me.Text = "数字范围"
+        UpDownFrom.Maximum = Decimal.MaxValue
+        UpDownTo.Maximum = Decimal.MaxValue
     End Sub
 
     Private Sub FormScopeNum_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim TempValue() As Decimal = {UpDownFrom.Value, UpDownTo.Value}
-        CallCom.Tag = New ChooseData With {.Index = CallCom.SelectedIndex, .Data = TempValue}
-        CallCom.Items(CallCom.SelectedIndex) = "数字（" & TempValue(0).ToString & "到" & TempValue(1).ToString & "）"
-    End Sub
-
-    Private Sub UpDownFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpDownFrom.ValueChanged
-        ' Keeps To at or above From.
-        UpDownTo.Minimum = UpDownFrom.Value
+        CallCom.Items(CallCom.SelectedIndex) = "数字（" & UpDownFrom.Value.ToString & "到" & UpDownTo.Value.ToString & "）"
     End Sub
 End Class

@@ -64,7 +64,10 @@ Public Class RuleTests
     <Fact>
     Public Sub FormatRuleTakesANumberRangeFromItsDialog()
         Dim Main As FormMain = Open(MakeFolder("b22.txt", "a1.txt", "bb22.txt", "c25x.txt"))
-        OnDialog(Of FormScopeNum)(Sub(f) f.UpDownFrom.Value = 10)
+        OnDialog(Of FormScopeNum)(Sub(f)
+                                      f.UpDownFrom.Value = 10
+                                      f.UpDownTo.Value = 30
+                                  End Sub)
         Dim Ticks As String() = TickBy(Of FormFormat)(Main, 1, 8, Sub(f)
                                                                       Pick(f.ComboListFormat.Lines(0)(0), 1)
                                                                       Pick(f.ComboListFormat.Lines(0).AddCombo(-1), 4)

@@ -68,15 +68,6 @@ Public Class ComboLinesCollection
         LayoutLines()
     End Sub
 
-    Public Sub Clear()
-        For Each OldLine As ComboLine In LineList
-            OldLine.Clear()
-            OldLine.EnableAddLineButton = False
-            OldLine.EnableRemoveLineButton = False
-        Next
-        LineList.Clear()
-    End Sub
-
     Friend Sub LayoutLines()
         For Each Line As ComboLine In LineList
             Line.LayoutCombos()

@@ -115,7 +115,7 @@ Public Class FormFormat
     End Sub
 
     Private Sub ComboListFormat_Combo_Removing(ByRef sender As ComboList.ComboPos, ByRef Cancel As Boolean) Handles ComboListFormat.Combo_Removing
-        If Me.ComboListFormat.Lines(0).ComboCount = 0 Then
+        If Me.ComboListFormat.Lines(0).ComboCount = 1 Then
             Cancel = True
         End If
     End Sub

@@ -621,12 +621,7 @@ Public Class FormMain
                             Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
                             ItFix.ShowDialog(Me)
                         End If
-                    Case 0
-                        If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
-                            Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
-                            ItFix.ShowDialog(Me)
-                        End If
-                    Case 1, 3
+                    Case 0, 1, 3
                     Case 2, 4
                         Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
                             Case 1
@@ -664,11 +659,6 @@ Public Class FormMain
                         If T.ComboIndex >= 0 Then
                             Select Case DirectCast(ComboListReplace.Lines(1)(T.ComboIndex), ComboBox).SelectedIndex
                                 Case -1
-                                    If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
-                                        Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
-                                        ItFix.ShowDialog(Me)
-                                    End If
-                                Case 0
                                     If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
                                         Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
                                         ItFix.ShowDialog(Me)
@@ -763,8 +753,10 @@ Public Class FormMain
 
     '必须包含的字符kw=(str)>范围选择事件
     Private Sub ComboExtractChoose1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboExtractChoose1.SelectedIndexChanged
-        Select Case ComboExtractChoose1.SelectedIndex
-            Case 3
+        ' 字符（范围） stands at another place in the file list than in the folder list, so it is
+        ' told by its text.
+        Select Case ComboExtractChoose1.SelectedItem
+            Case ChooseFileStr(3)
                 Dim ItFix As New FormScopeStr(ComboExtractChoose1)
                 ItFix.ShowDialog(Me)
         End Select

@@ -124,9 +124,9 @@ Module ModuleChoose
         For Each Data1 In Data
             Dim pos As Integer = 0
             ' Every group must be found at some start position for the name to pass. An empty
-            ' group list passes every name.
+            ' group list passes every name; an empty name matches no group.
             Do While Not MatchConnect(FileName, pos, Data1)
-                If pos = FileName.Count - 1 Then Return False
+                If pos >= FileName.Count - 1 Then Return False
                 pos += 1
             Loop
         Next
@@ -149,7 +149,7 @@ Module ModuleChoose
             Dim pos As Integer = 0
             Do While Not MatchConnect(FileName, pos, Data1)
                 ' This is the inverse of Choose3: True as soon as one group is found nowhere.
-                If pos = FileName.Count - 1 Then Return True
+                If pos >= FileName.Count - 1 Then Return True
                 pos += 1
             Loop
         Next
@@ -171,7 +171,7 @@ Module ModuleChoose
             Do
                 ' Any one group found at any start position selects the name.
                 If MatchConnect(FileName, pos, Data1) Then Return True
-                If pos = FileName.Count - 1 Then Exit Do
+                If pos >= FileName.Count - 1 Then Exit Do
                 pos += 1
             Loop
         Next
@@ -193,7 +193,7 @@ Module ModuleChoose
             Do
                 ' This is the inverse of Choose5: one group found anywhere rejects the name.
                 If MatchConnect(FileName, pos, Data1) Then Return False
-                If pos = FileName.Count - 1 Then Exit Do
+                If pos >= FileName.Count - 1 Then Exit Do
                 pos += 1
             Loop
         Next

@@ -780,7 +780,7 @@ Module ModuleReplace
                             Case -1
                                 AfterFile(i) &= DirectCast(NewData(k).Data, String)
                             Case 0
-                                AfterFile(i) &= ni.Num.ToString
+                                AfterFile(i) &= Mid(FileNames(i), pos + 1, ni.Length)
                             Case 1
                                 AfterFile(i) &= CB(k).DoWork(ni.Num).ToString
                             Case 2
@@ -790,9 +790,9 @@ Module ModuleReplace
                     Next
                     pos += ni.Length
                 ElseIf ni.Num > -1 Then
-                    ' An out-of-range number is written back through ni.Num.ToString rather than
-                    ' copied from the name, and it skips ni.Length characters.
-                    AfterFile(i) &= ni.Num.ToString
+                    ' An out-of-range number is copied from the name as it stands, leading zeros
+                    ' included, and the scan skips its ni.Length characters.
+                    AfterFile(i) &= Mid(FileNames(i), pos + 1, ni.Length)
                     pos += ni.Length
                 Else
                     AfterFile(i) &= FileNames(i)(pos)

@@ -509,25 +509,22 @@ Module ModuleClassify
             ' is re-enabled.
             GoTo 100
         End Try
-        ' There is one gap per item after the first in sorted order, hence Count - 2 as the upper
-        ' bound.
-        ReDim TimeDif(FileNames.Count - 2)
+        ' There is one gap per distinct value after the first in sorted order, hence Count - 2 as
+        ' the upper bound. Slot m holds the gap between keys m and m + 1.
+        ReDim TimeDif(Ddic.Count - 2)
         m = -1
         For Each de In Ddic
-            ' The loop bounds are fixed from m on entry, so each key runs once per item it holds,
-            ' and m ends one past the last slot filled. The very first item only sets PreTime,
-            ' because m is -1 there. With distinct values 10, 20, 100 and 110, slots 0 to 2
-            ' receive 10, 80 and 10. Every item stored under a later key receives that key's gap
-            ' from the previous key.
-            For m = m To de.Value.Count + m - 1
-                If m > -1 Then
-                    TimeDif(m) = DateToSec((de.Key - PreTime))
-                End If
-            Next
+            ' The first key only sets PreTime, because m is -1 there. With values 10, 20, 100 and
+            ' 110, slots 0 to 2 receive 10, 80 and 10; items sharing a key add no gap.
+            If m > -1 Then
+                TimeDif(m) = DateToSec((de.Key - PreTime))
+            End If
+            m += 1
             PreTime = de.Key
         Next
         ' Int truncates before CInt, so the average never rounds up: 33.3 and 33.9 both give 33.
-        Average = CInt(Int(TimeDif.Average))
+        ' A single key leaves no gap, and everything stays in one group.
+        If TimeDif.Count > 0 Then Average = CInt(Int(TimeDif.Average))
         '以下为无递归的平均数查找，递归有抛出异常危险
         For i = 0 To TimeDif.Count - 1
             ' A gap opens a new group when gap \ Average exceeds SensiLevel, that is, when the gap
@@ -648,19 +645,18 @@ Module ModuleClassify
             GoTo 100
 
         End Try
-        ReDim TimeDif(FileNames.Count - 2)
+        ReDim TimeDif(Ddic.Count - 2)
         m = -1
         For Each de In Ddic
-            For m = m To de.Value.Count + m - 1
-                If m > -1 Then
-                    ' This uses the same gap scheme as the date grouping, here in bytes, so no
-                    ' DateToSec conversion is needed.
-                    TimeDif(m) = de.Key - PreTime
-                End If
-            Next
+            If m > -1 Then
+                ' This uses the same gap scheme as the date grouping, here in bytes, so no
+                ' DateToSec conversion is needed.
+                TimeDif(m) = de.Key - PreTime
+            End If
+            m += 1
             PreTime = de.Key
         Next
-        Average = CDec(Int(TimeDif.Average))
+        If TimeDif.Count > 0 Then Average = CDec(Int(TimeDif.Average))
         '以下为无递归的平均数查找，递归有抛出异常危险
         For i = 0 To TimeDif.Count - 1
             If TimeDif(i) \ Average > SensiLevel Then
@@ -742,17 +738,16 @@ Module ModuleClassify
                 Ddic(dTime).Add(h)
             End If
         Next
-        ReDim TimeDif(FileNames.Count - 2)
+        ReDim TimeDif(Ddic.Count - 2)
         m = -1
         For Each de In Ddic
-            For m = m To de.Value.Count + m - 1
-                If m > -1 Then
-                    TimeDif(m) = de.Key - PreTime
-                End If
-            Next
+            If m > -1 Then
+                TimeDif(m) = de.Key - PreTime
+            End If
+            m += 1
             PreTime = de.Key
         Next
-        Average = CInt(Int(TimeDif.Average))
+        If TimeDif.Count > 0 Then Average = CInt(Int(TimeDif.Average))
         '以下为无递归的平均数查找，递归有抛出异常危险
         For i = 0 To TimeDif.Count - 1
             If TimeDif(i) \ Average > SensiLevel Then

@@ -840,7 +840,7 @@ Module ModuleClassify
     ''' Makes and shows a dialog on the thread of Owner, where Mono's X11 driver has to run it (a
     ''' tree made on a worker waits there for ever), and hands its result back to the worker.
     ''' </summary>
-    Friend Function ShowOnOwner(ByVal Owner As FormMain, ByVal MakeDialog As Func(Of Form)) As DialogResult
+    Friend Function ShowOnOwner(ByVal Owner As FormMain, ByVal MakeDialog As Func(Of FormDialog)) As DialogResult
         Return CType(Owner.Invoke(New Func(Of DialogResult)(Function() MakeDialog().ShowDialog)), DialogResult)
     End Function
 

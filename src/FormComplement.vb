@@ -6,6 +6,10 @@ Public Class FormComplement
         InitializeComponent()
         CallCom = CallCombo
         ' Add any initialization after the InitializeComponent() call.
+        ' Mono drops the first number typed into a box whose text has not changed since it was
+        ' made; one step up and back changes it once, so that a typed number counts.
+        UpDownLength.UpButton()
+        UpDownLength.DownButton()
     End Sub
     Private Sub FormComplement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If CallCom.Tag Is Nothing Then Exit Sub

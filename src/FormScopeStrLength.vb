@@ -10,6 +10,10 @@ Public Class FormScopeStrLength
 
         ' 在 InitializeComponent() 调用之后添加任何初始化。
         CallCom = CallCombo
+        ' Mono drops the first number typed into a box whose text has not changed since it was
+        ' made; one step up and back changes it once, so that a typed number counts.
+        UpDownFrom.UpButton()
+        UpDownFrom.DownButton()
     End Sub
 
     Private Sub FormScopeStrLength_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -88,7 +88,6 @@ Partial Class FormStartIndex
         Me.UpDownNum.Name = "UpDownNum"
         Me.UpDownNum.Size = New System.Drawing.Size(157, 21)
         Me.UpDownNum.TabIndex = 2
-        Me.UpDownNum.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'LabelFill
         '
@@ -107,7 +106,6 @@ Partial Class FormStartIndex
         Me.UpDownFill.Name = "UpDownFill"
         Me.UpDownFill.Size = New System.Drawing.Size(38, 21)
         Me.UpDownFill.TabIndex = 4
-        Me.UpDownFill.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'LabelFillString
         '

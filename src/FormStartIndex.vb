@@ -11,6 +11,12 @@ Public Class FormStartIndex
 
         ' 在 InitializeComponent() 调用之后添加任何初始化。
         CallCom = CallCombo
+        ' Mono drops the first number typed into a box whose text has not changed since it was
+        ' made; one step up and back changes it once, so that a typed number counts.
+        UpDownNum.UpButton()
+        UpDownNum.DownButton()
+        UpDownFill.UpButton()
+        UpDownFill.DownButton()
     End Sub
 
     ''' <summary>

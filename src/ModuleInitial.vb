@@ -61,9 +61,10 @@ Module ModuleInitial
     Friend Sub ReFreshFolders(ByRef Owner As FormMain, ByRef Root As String)
         '清空所有
         With Owner
-            ' A two-character root such as "C:" gets a trailing backslash so it names the drive
-            ' root; Root is ByRef, so the caller's string changes too.
-            If Root.Count = 2 Then Root = Root & "\"
+            ' A bare root, "C:" on Windows or the "" that a first-level folder's parent is cut to
+            ' on Linux, gets a trailing separator so it names the root; Root is ByRef, so the
+            ' caller's string changes too.
+            If Root.Count = 2 OrElse Root = "" Then Root = Root & IO.Path.DirectorySeparatorChar
             .TextPath.Text = Root
             .TextPath.Tag = Root
             .PictureWait.Visible = True
@@ -77,7 +78,7 @@ Module ModuleInitial
     End Sub
     Friend Sub ReFreshList(ByRef Owner As FormMain, ByRef Root As String)
         With Owner
-            If Root.Count = 2 Then Root = Root & "\"
+            If Root.Count = 2 OrElse Root = "" Then Root = Root & IO.Path.DirectorySeparatorChar
             .Watcher.EnableRaisingEvents = False
             .PictureWait.Visible = True
             .ListFiles.Items.Clear()

@@ -35,6 +35,11 @@ Public Class JobTests
         Raise(Main.ComboDrive, "OnSelectedIndexChanged", EventArgs.Empty)
         WaitIdle(Main)
         Assert.Equal("/", Main.TextPath.Text)
+        GoTo_(Main, "/tmp")
+        Raise(Main.ButtonRefresh, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+        WaitIdle(Main)
+        Assert.Equal("/", Main.TextPath.Text)
+        Assert.Contains("tmp", Names(Main.ListFolder))
         Main.Close()
     End Sub
 
@@ -195,12 +200,15 @@ Public Class JobTests
         Dim Folder As String = MakeFolder("a.txt", "b.txt")
         Dim Main As FormMain = Open(Folder)
         Dim Name As ComboLine = Main.ComboListCommon.Lines(1)
+        Dim Shown As FormStartIndex = Nothing
         OnDialog(Of FormStartIndex)(Sub(f)
-                                        f.UpDownNum.Value = 5
-                                        f.UpDownFill.Value = 3
+                                        Shown = f
+                                        TypeNumber(f.UpDownNum, "5")
+                                        TypeNumber(f.UpDownFill, "3")
                                         f.OK_Button.PerformClick()
                                     End Sub)
         Name(0).SelectedIndex = 2
+        Assert.True(Shown.IsDisposed)
         Run(Main, Main.LinkChangeCommon)
         Assert.Equal({"005.txt", "006.txt"}, Names(Main.ListFiles))
         OnMessage(DialogResult.Yes)

@@ -45,7 +45,7 @@ Public Class RuleTests
         File.SetLastWriteTime(Path.Combine(Folder, "a.txt"), New Date(2001, 5, 1))
         Dim Main As FormMain = Open(Folder)
         Assert.Equal({"bbbbb.txt"}, TickBy(Of FormScopeFileLength)(Main, 0, 11, Sub(f)
-                                                                                     f.UpDownFrom.Value = 6
+                                                                                     TypeNumber(f.UpDownFrom, "6")
                                                                                      f.UpDownTo.Value = 9
                                                                                  End Sub))
         Assert.Equal({"a.txt"}, TickBy(Of FormScopeDate)(Main, 0, 12, Sub(f)
@@ -73,6 +73,15 @@ Public Class RuleTests
                                                                       Pick(f.ComboListFormat.Lines(0).AddCombo(-1), 4)
                                                                   End Sub)
         Assert.Equal({"b22.txt"}, Ticks)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyExtensionMatchesNoGroup()
+        Dim Main As FormMain = Open(MakeFolder("readme", "a.txt"))
+        Dim Txt As Action(Of FormIncludeChoose) = Sub(f) f.ComboListChoose.Lines(0)(0).Text = "txt"
+        Assert.Equal({"a.txt"}, TickBy(Main, 2, 3, Txt))
+        Assert.Equal({"readme"}, TickBy(Main, 2, 6, Txt))
         Main.Close()
     End Sub
 
@@ -124,7 +133,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub ReplaceInsideLetterAndNumberRanges()
-        Dim Main As FormMain = Open(MakeFolder("abcd5x22y40.txt"))
+        Dim Main As FormMain = Open(MakeFolder("abcd05x22y40.txt"))
         Dim Rule As ComboList = Main.ComboListReplace
         Rule.Lines(0)(0).SelectedIndex = 1
         OnDialog(Of FormScopeLetter)(Sub(f)
@@ -134,20 +143,20 @@ Public Class RuleTests
         Pick(Rule.Lines(0)(1), 3)
         Pick(Rule.Lines(1)(0), 1)
         Run(Main, Main.LinkReplaceReplace)
-        Assert.Equal("aBCd5x22y40.txt", Main.ListFiles.Items(0).Text)
+        Assert.Equal("aBCd05x22y40.txt", Main.ListFiles.Items(0).Text)
         OnDialog(Of FormScopeNum)(Sub(f)
                                       f.UpDownFrom.Value = 10
                                       f.UpDownTo.Value = 30
                                   End Sub)
         Pick(Rule.Lines(0)(1), 4)
         OnDialog(Of FormComplement)(Sub(f)
-                                        f.UpDownLength.Value = 4
+                                        TypeNumber(f.UpDownLength, "4")
                                         f.TextFillStr.Text = "0"
                                         f.ButtonOk.PerformClick()
                                     End Sub)
         Pick(Rule.Lines(1)(0), 2)
         Run(Main, Main.LinkReplaceReplace)
-        Assert.Equal("aBCd5x0022y40.txt", Main.ListFiles.Items(0).Text)
+        Assert.Equal("aBCd05x0022y40.txt", Main.ListFiles.Items(0).Text)
         Main.Close()
     End Sub
 
@@ -237,6 +246,26 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ExtractFoldersOfALevelByACharacterRange()
+        Dim Folder As String = MakeFolder("top/in1/a.txt", "top/xin/b.txt")
+        Dim Main As FormMain = Open(Folder)
+        Main.RadioFolder.Checked = True
+        WaitIdle(Main)
+        OnDialog(Of FormFloorPos)(Sub(f) f.UpDownNum.Value = 1)
+        Main.ComboExtractRange.SelectedIndex = 2
+        OnDialog(Of FormScopeStr)(Sub(f)
+                                      f.ComboTo.SelectedIndex = 0
+                                      f.UpDownTo.Value = 2
+                                  End Sub)
+        Main.ComboExtractChoose1.SelectedIndex = 1
+        OnDialog(Of FormIncludeChoose)(Sub(f) f.ComboListChoose.Lines(0)(0).Text = "in")
+        Main.ComboExtractChoose2.SelectedIndex = 1
+        Run(Main, Main.LinkExtractTo)
+        Assert.Equal({"in1", "in1/a.txt", "top", "top/xin", "top/xin/b.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub ExtractAsksOnAClashAndCanStopOrGoOnForAll()
         Dim Folder As String = MakeFolder("a.txt", "b.txt", "top/a.txt", "top/b.txt", "top/s/x.txt")
         Dim Main As FormMain = Open(Folder)
@@ -267,21 +296,25 @@ Public Class RuleTests
         Dim Main As FormMain = Open(Folder)
         Main.ComboClassifyAction.SelectedIndex = 1
         Type(Main.ComboListClassify.Lines(1)(0), "g")
-        Dim Asked As Integer
-        OnDialog(Of FormClassifyInf)(Sub(f) f.ButtonOK.PerformClick())
+        Dim Shown As New List(Of Form)
+        OnDialog(Of FormClassifyInf)(Sub(f)
+                                         Shown.Add(f)
+                                         f.ButtonOK.PerformClick()
+                                     End Sub)
         OnDialog(Of FormIOError)(Sub(f)
-                                     Asked += 1
+                                     Shown.Add(f)
                                      f.ButtonOkAll.PerformClick()
                                  End Sub)
         Run(Main, Main.LinkClassify)
-        Assert.Equal(1, Asked)
+        Assert.Equal(2, Shown.Count)
         Assert.Contains("g/c.txt", Files(Folder))
+        Assert.True(Shown.All(Function(f) f.IsDisposed))
         Main.Close()
     End Sub
 
     <Fact>
     Public Sub SmartClassifyGroupsByNameLength()
-        Dim Folder As String = MakeFolder("a.txt", "ab.txt", "abc.txt", "abcd.txt", "abcdefghijklmnopqrstuvwxyzabcdef.txt")
+        Dim Folder As String = MakeFolder("a.txt", "b.txt", "ab.txt", "abc.txt", "abcd.txt", "abcdefghijklmnopqrstuvwxyzabcdef.txt")
         Dim Main As FormMain = Open(Folder)
         Main.ComboClassifyType2.SelectedIndex = 4
         Dim Name As ComboLine = Main.ComboListClassify.Lines(1)
@@ -296,16 +329,16 @@ Public Class RuleTests
         Run(Main, Main.LinkClassify)
         Assert.Equal({"5-8", "36-36"}, Groups)
         Assert.Contains("5-8/abcd.txt", Files(Folder))
+        Assert.Contains("5-8/b.txt", Files(Folder))
         Main.Close()
     End Sub
 
     <Fact>
     Public Sub SmartClassifyGroupsBySizeAndDate()
-        Dim Folder As String = MakeFolder("a.txt", "bb.txt", "ccc.txt", "dddd.txt", "abcdefghijklmnopqrstuvwxyzabcdef.txt")
-        Dim Day As Date = New Date(2001, 1, 1)
+        Dim Folder As String = MakeFolder("a.txt", "e.txt", "bb.txt", "ccc.txt", "dddd.txt", "abcdefghijklmnopqrstuvwxyzabcdef.txt")
         For Each Entry As String In Directory.GetFiles(Folder)
-            File.SetLastWriteTime(Entry, If(Entry.EndsWith("def.txt"), New Date(2010, 1, 1), Day))
-            Day = Day.AddDays(1)
+            Dim Length As Integer = Path.GetFileName(Entry).Length
+            File.SetLastWriteTime(Entry, If(Length > 8, New Date(2010, 1, 1), New Date(2001, 1, Length - 4)))
         Next
         Dim Main As FormMain = Open(Folder)
         Dim Groups As New List(Of String)
@@ -320,6 +353,12 @@ Public Class RuleTests
         Name.AddCombo(1)
         Confirm()
         Run(Main, Main.LinkClassify)
+        For Each Item As ListViewItem In Main.ListFiles.Items
+            Item.Checked = Item.Text.Length = 5
+        Next
+        Confirm()
+        Run(Main, Main.LinkClassify)
+        Click(Main.LinkAll)
         Main.ComboClassifyType2.SelectedIndex = 2
         Main.ComboListClassify.Lines(0)(0).SelectedIndex = 1
         For Each Part As Integer In {0, 1}
@@ -330,7 +369,7 @@ Public Class RuleTests
         Name.InsertCombo(1, -1).Text = "-"
         Confirm()
         Run(Main, Main.LinkClassify)
-        Assert.Equal({"5B-8B", "36B-36B", "2001-2001", "2010-2010"}, Groups)
+        Assert.Equal({"5B-8B", "36B-36B", "5B-5B", "2001-2001", "2010-2010"}, Groups)
         Main.Close()
     End Sub
 

@@ -75,6 +75,13 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
+    ''' Types Number over a number box, as keys typed into its text part do.
+    ''' </summary>
+    Friend Sub TypeNumber(ByVal Box As NumericUpDown, ByVal Number As String)
+        Box.Controls.OfType(Of TextBox).Single.Text = Number
+    End Sub
+
+    ''' <summary>
     ''' Clicks a link of the main window and waits until the task it starts has given the form back.
     ''' </summary>
     Friend Sub Run(ByVal Main As FormMain, ByVal Link As LinkLabel)

@@ -658,8 +658,8 @@ Public Class FormMain
 
                         If T.ComboIndex >= 0 Then
                             Select Case DirectCast(ComboListReplace.Lines(1)(T.ComboIndex), ComboBox).SelectedIndex
-                                Case -1
-                                    If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                                Case -1, 5, 6
+                                    If T.SelectIndex = 1 Then
                                         Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
                                         ItFix.ShowDialog(Me)
                                     End If

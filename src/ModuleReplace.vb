@@ -200,7 +200,7 @@ Module ModuleReplace
                     ' Tag-copying cases in ReplaceReplace.
                     If Not .Lines(2)(ComboIndex).Tag Is Nothing Then
                         Select Case CType(.Lines(1)(i), LimitCombo).SelectedIndex
-                            Case -1
+                            Case -1, 5, 6
                                 Select Case tmpL3.SelectIndex
                                     Case 1
                                         tmpL3.Data = DirectCast(.Lines(2)(ComboIndex).Tag, ChooseData).Data

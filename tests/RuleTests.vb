@@ -182,6 +182,26 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub FormatReplacePadsAnyContentOfALaterGroup()
+        Dim Main As FormMain = Open(MakeFolder("a1bc.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Pick(Rule.Lines(0)(1), 5)
+        Pick(Rule.Lines(1)(0), 2)
+        Rule.Lines(1).AddCombo(-1)
+        Pick(Rule.Lines(1)(1), 6)
+        Pick(Rule.Lines(2)(0), 0)
+        OnDialog(Of FormComplement)(Sub(f)
+                                        TypeNumber(f.UpDownLength, "8")
+                                        f.TextFillStr.Text = "_"
+                                        f.ButtonOk.PerformClick()
+                                    End Sub)
+        Pick(Rule.Lines(2).AddCombo(-1), 5)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal("a1__bc.txt", Main.ListFiles.Items(0).Text)
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub AWrongFormulaShowsTheCompilersMessage()
         Dim Main As FormMain = Open(MakeFolder("a1.txt"))
         Dim Rule As ComboList = Main.ComboListReplace

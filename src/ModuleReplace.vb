@@ -769,7 +769,7 @@ Module ModuleReplace
         Next
         For i = 0 To FileNames.Count - 1
             pos = 0
-            Do
+            Do While pos < FileNames(i).Count
                 ' GetNum reports a Num of -1 when no number starts at pos. In that case one
                 ' character is copied and the scan moves on by one.
                 ni = GetNum(FileNames(i), pos)
@@ -798,7 +798,7 @@ Module ModuleReplace
                     AfterFile(i) &= FileNames(i)(pos)
                     pos += 1
                 End If
-            Loop While pos < FileNames(i).Count
+            Loop
         Next
         Owner.BeginInvoke(CompleteCallBack, Owner, AfterFile)
     End Sub
@@ -990,9 +990,9 @@ EndOr:
                     ' 3 - 1 = 2, which is "ab".
                     rg(j - 1).Length = rg(j).StartPos - rg(j - 1).StartPos
                 End If
-                ' The name ran out before the last segment was tried, so there is no full match
-                ' and the name stays as it is.
-                If Pos >= FileNames(i).Count AndAlso j <> FormatData.Count - 1 Then
+                ' The name ran out before the last segment was tried, or the last segment ran past
+                ' its end, so there is no full match and the name stays as it is.
+                If Pos > FileNames(i).Count OrElse (Pos = FileNames(i).Count AndAlso j <> FormatData.Count - 1) Then
                     AfterFile(i) = FileNames(i)
                     GoTo NextFile
                 End If
@@ -1093,6 +1093,11 @@ NextFile:
         For i As Integer = 0 To FileNames.Count - 1
             Dim Pos As Integer = 0
             orSection = False
+            ' An empty name has nothing to match, as in Replace5, and stays as it is.
+            If Pos = FileNames(i).Count Then
+                AfterFile(i) = FileNames(i)
+                Continue For
+            End If
             For j As Integer = 0 To FormatData.Count - 1
                 If Not orSection Then
                     Select Case FormatData(j).Index
@@ -1151,10 +1156,9 @@ NextFile:
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = ni.Length}
                                 Pos += ni.Length
                                 GoTo CheckEnd
-                            ElseIf ni.Num > -1 Then
-                                Pos += ni.Length
                             Else
-                                Pos += 1
+                                AfterFile(i) = FileNames(i)
+                                GoTo NextFile
                             End If
                         Case 5
                             rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = DirectCast(FormatData(j).Data, Integer)}

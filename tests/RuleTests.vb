@@ -171,10 +171,6 @@ Public Class RuleTests
         Pick(Rule.Lines(1)(1), 2)
         Pick(Rule.Lines(2)(0), 5)
         Type(Rule.Lines(2).AddCombo(-1), "-")
-        OnDialog(Of FormComplement)(Sub(f)
-                                        f.TextFillStr.Text = "0"
-                                        f.ButtonOk.PerformClick()
-                                    End Sub)
         Pick(Rule.Lines(2).AddCombo(-1), 1)
         Run(Main, Main.LinkReplaceReplace)
         Assert.Equal("x7-汉.txt", Main.ListFiles.Items(0).Text)
@@ -198,6 +194,72 @@ Public Class RuleTests
         Pick(Rule.Lines(2).AddCombo(-1), 5)
         Run(Main, Main.LinkReplaceReplace)
         Assert.Equal("a1__bc.txt", Main.ListFiles.Items(0).Text)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormatContainsKeepsANameTheLastSegmentRunsPast()
+        Dim Main As FormMain = Open(MakeFolder("k2wxy.txt", "v9.c"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Pick(Rule.Lines(0)(1), 5)
+        Pick(Rule.Lines(1)(0), 2)
+        Rule.Lines(1).AddCombo(-1)
+        OnDialog(Of FormStrLength)(Sub(f) f.UpDownNum.Value = 3)
+        Pick(Rule.Lines(1)(1), 5)
+        Pick(Rule.Lines(2)(0), 4)
+        Type(Rule.Lines(2).AddCombo(-1), "-")
+        Pick(Rule.Lines(2).AddCombo(-1), 0)
+        Click(Main.LinkAll)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal({"kwxy-2.txt", "v9.c"}, Names(Main.ListFiles))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormatFitsKeepsANameWhoseNumberRangeDoesNotFit()
+        Dim Main As FormMain = Open(MakeFolder("6c.txt", "x5a.txt", "ab7.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Rule.Lines(0)(0).SelectedIndex = 1
+        Pick(Rule.Lines(0)(1), 6)
+        OnDialog(Of FormScopeNum)(Sub(f)
+                                      f.UpDownFrom.Value = 1
+                                      f.UpDownTo.Value = 9
+                                  End Sub)
+        Pick(Rule.Lines(1)(0), 4)
+        Rule.Lines(1).AddCombo(-1)
+        Pick(Rule.Lines(1)(1), 1)
+        Pick(Rule.Lines(2)(0), 0)
+        Pick(Rule.Lines(2).AddCombo(-1), 5)
+        Click(Main.LinkAll)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal({"6C.txt", "ab7.txt", "x5a.txt"}, Names(Main.ListFiles))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyExtensionStaysAsItIs()
+        Dim Main As FormMain = Open(MakeFolder("d.mp4", "readme"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Rule.Lines(0)(0).SelectedIndex = 2
+        OnDialog(Of FormScopeNum)(Sub(f)
+                                      f.UpDownFrom.Value = 1
+                                      f.UpDownTo.Value = 9
+                                  End Sub)
+        Pick(Rule.Lines(0)(1), 4)
+        OnDialog(Of FormComplement)(Sub(f)
+                                        TypeNumber(f.UpDownLength, "2")
+                                        f.TextFillStr.Text = "0"
+                                        f.ButtonOk.PerformClick()
+                                    End Sub)
+        Pick(Rule.Lines(1)(0), 2)
+        Click(Main.LinkAll)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal({"d.mp04", "readme"}, Names(Main.ListFiles))
+        Pick(Rule.Lines(0)(1), 6)
+        Pick(Rule.Lines(1)(0), 2)
+        Pick(Rule.Lines(2)(0), 0)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal({"d.mp04", "readme"}, Names(Main.ListFiles))
         Main.Close()
     End Sub
 

@@ -825,9 +825,10 @@ Module ModuleReplace
         For i As Integer = 0 To FileNames.Count - 1
             Dim Pos As Integer = 0
             orSection = False
-' Matching restarts at segment 0 from the current Pos each time a segment fails, so the first
-' place in the name where all segments match in a row is used. Reaching the end of the name means
-' no match, and the name is left unchanged.
+' Matching restarts at segment 0 each time a segment fails, so the first place in the name where
+' all segments match in a row is used. A later segment's failure starts the next attempt one
+' character after the failed attempt's first one (rg(0).StartPos is that 0-based position). Reaching
+' the end of the name means no match, and the name is left unchanged.
 LoopStart:
             If Pos = FileNames(i).Count Then
                 AfterFile(i) = FileNames(i)
@@ -842,14 +843,14 @@ LoopStart:
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = tmpstr.Count}
                                 Pos += tmpstr.Count
                             Else
-                                Pos += 1
+                                Pos = If(j > 0, rg(0).StartPos, Pos + 1)
                                 GoTo LoopStart
                             End If
                         Case 0
                             If IsChinese(FileNames(i)(Pos)) Then
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = 1}
                             Else
-                                Pos += 1
+                                Pos = If(j > 0, rg(0).StartPos, Pos + 1)
                                 GoTo LoopStart
                             End If
                             Pos += 1
@@ -857,7 +858,7 @@ LoopStart:
                             If IsMatch(FileNames(i)(Pos), "a"c, "z"c) OrElse IsMatch(FileNames(i)(Pos), "A"c, "Z"c) Then
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = 1}
                             Else
-                                Pos += 1
+                                Pos = If(j > 0, rg(0).StartPos, Pos + 1)
                                 GoTo LoopStart
                             End If
                             Pos += 1
@@ -865,7 +866,7 @@ LoopStart:
                             If IsMatch(FileNames(i)(Pos), "0"c, "9"c) Then
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = 1}
                             Else
-                                Pos += 1
+                                Pos = If(j > 0, rg(0).StartPos, Pos + 1)
                                 GoTo LoopStart
                             End If
                             Pos += 1
@@ -873,7 +874,7 @@ LoopStart:
                             If IsMatch(FileNames(i)(Pos), DirectCast(FormatData(j).Data(0), Char), DirectCast(FormatData(j).Data(1), Char)) Then
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = 1}
                             Else
-                                Pos += 1
+                                Pos = If(j > 0, rg(0).StartPos, Pos + 1)
                                 GoTo LoopStart
                             End If
                             Pos += 1
@@ -882,10 +883,10 @@ LoopStart:
                             If ni.Num >= DirectCast(FormatData(j).Data(0), Decimal) AndAlso ni.Num <= DirectCast(FormatData(j).Data(1), Decimal) Then
                                 rg(j) = New StrRange With {.StartPos = Pos + 1, .Length = ni.Length}
                             ElseIf ni.Num > -1 Then
-                                Pos += ni.Length
+                                Pos = If(j > 0, rg(0).StartPos, Pos + ni.Length)
                                 GoTo LoopStart
                             Else
-                                Pos += 1
+                                Pos = If(j > 0, rg(0).StartPos, Pos + 1)
                                 GoTo LoopStart
                             End If
                             Pos += ni.Length

@@ -198,6 +198,22 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub FormatContainsRetriesOneCharacterAfterAFailedStart()
+        Dim Main As FormMain = Open(MakeFolder("x9.txt", "file7.txt", "ab7.dat", "none.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Pick(Rule.Lines(0)(1), 5)
+        Pick(Rule.Lines(1)(0), 1)
+        Rule.Lines(1).AddCombo(-1)
+        Pick(Rule.Lines(1)(1), 2)
+        Pick(Rule.Lines(2)(0), 1)
+        Pick(Rule.Lines(2).AddCombo(-1), 5)
+        Click(Main.LinkAll)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal({"X9.txt", "aB7.dat", "filE7.txt", "none.txt"}, Names(Main.ListFiles))
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub FormatContainsKeepsANameTheLastSegmentRunsPast()
         Dim Main As FormMain = Open(MakeFolder("k2wxy.txt", "v9.c"))
         Dim Rule As ComboList = Main.ComboListReplace

@@ -140,6 +140,8 @@ Module ModuleClassify
                             Dim Rdata2(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For i As Integer = 0 To Exdata.Count - 1
                                 Exdata(i) = CType(.ComboListClassify.Lines(0)(i).Tag, ChooseData)
+                                ' The rule run is the one the box shows; its Tag counts only for it.
+                                Exdata(i).Index = CType(.ComboListClassify.Lines(0)(i), ComboBox).SelectedIndex
                             Next
                             For i As Integer = 0 To Exdata.Count - 1
                                 Rdata1(i) = CType(.ComboListClassify.Lines(1)(i), ComboBox).Text

@@ -472,6 +472,22 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub FilterClassifyRunsTheRuleTheBoxShows()
+        Dim Folder As String = MakeFolder("a.txt", "b.txt")
+        Dim Main As FormMain = Open(Folder)
+        Dim Rule As ComboList = Main.ComboListClassify
+        OnDialog(Of FormIncludeChoose)(Sub(f) f.ComboListChoose.Lines(0)(0).Text = "zzz")
+        Rule.Lines(0)(0).SelectedIndex = 1
+        WaitFor(Function() Rule.Lines(0)(0).Tag IsNot Nothing AndAlso Application.OpenForms.OfType(Of FormIncludeChoose).Count = 0)
+        Rule.Lines(0)(0).SelectedIndex = 0
+        Rule.Lines(1)(0).Text = "G"
+        OnDialog(Of FormClassifyInf)(Sub(f) f.ButtonOK.PerformClick())
+        Run(Main, Main.LinkClassify)
+        Assert.Equal({"G", "G/a.txt", "G/b.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub ClassifyByACharacterRange()
         Dim Folder As String = MakeFolder("a1.txt", "a2.txt", "b1.txt")
         Dim Main As FormMain = Open(Folder)

@@ -525,8 +525,10 @@ Module ModuleClassify
             PreTime = de.Key
         Next
         ' Int truncates before CInt, so the average never rounds up: 33.3 and 33.9 both give 33.
-        ' A single key leaves no gap, and everything stays in one group.
-        If TimeDif.Count > 0 Then Average = CInt(Int(TimeDif.Average))
+        ' DateToSec counts whole seconds, so the average is at least one second: times less than a
+        ' second apart give gaps of 0 and stay in one group. A single key leaves no gap, and
+        ' everything stays in one group.
+        If TimeDif.Count > 0 Then Average = Math.Max(1, CInt(Int(TimeDif.Average)))
         '以下为无递归的平均数查找，递归有抛出异常危险
         For i = 0 To TimeDif.Count - 1
             ' A gap opens a new group when gap \ Average exceeds SensiLevel, that is, when the gap

@@ -472,6 +472,27 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub DateClassifyKeepsTimesWithinASecondInOneGroup()
+        Dim Folder As String = MakeFolder("a.txt", "b.txt", "c.txt")
+        Dim Tenths As Integer = 1
+        For Each Entry As String In Directory.GetFiles(Folder)
+            File.SetLastWriteTime(Entry, New Date(2021, 5, 5, 10, 0, 0).AddMilliseconds(100 * Tenths))
+            Tenths += 3
+        Next
+        Dim Main As FormMain = Open(Folder)
+        Main.ComboClassifyType2.SelectedIndex = 2
+        Main.ComboListClassify.Lines(0)(0).SelectedIndex = 1
+        Dim Name As ComboLine = Main.ComboListClassify.Lines(1)
+        OnDialog(Of FormChooseDateFormat)(Sub(f) f.TextFormat.Text = "yyyyMMdd")
+        Name.AddCombo(0)
+        Name.RemoveCombo(0)
+        OnDialog(Of FormClassifyInf)(Sub(f) f.ButtonOK.PerformClick())
+        Run(Main, Main.LinkClassify)
+        Assert.Equal({"20210505", "20210505/a.txt", "20210505/b.txt", "20210505/c.txt"}, Files(Folder))
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub FilterClassifyRunsTheRuleTheBoxShows()
         Dim Folder As String = MakeFolder("a.txt", "b.txt")
         Dim Main As FormMain = Open(Folder)

@@ -1095,7 +1095,7 @@ NextFile:
             Dim Pos As Integer = 0
             orSection = False
             ' An empty name has nothing to match, as in Replace5, and stays as it is.
-            If Pos = FileNames(i).Count Then
+            If FileNames(i) = "" Then
                 AfterFile(i) = FileNames(i)
                 Continue For
             End If

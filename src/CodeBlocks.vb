@@ -15,6 +15,7 @@ Public Class CodeBlocks
         CP.GenerateExecutable = False
         CP.GenerateInMemory = True
         Dim CR As CompilerResults
+        If Not IsPureExpression(formula) Then Err.Raise(513, Me, FormulaError)
         ' Only modes 0 and 1 are handled.
         Select Case GenerateMode
             Case 0
@@ -39,6 +40,7 @@ Public Class CodeBlocks
         CP.GenerateExecutable = False
         CP.GenerateInMemory = True
         Dim CR As CompilerResults
+        If Not IsPureExpression(formula) Then Return FormulaError
         Select Case GenerateMode
             Case 0
                 CR = VB.CompileAssemblyFromSource(CP, GenerateCodeBlocks_xMath_int(formula))
@@ -59,6 +61,17 @@ Public Class CodeBlocks
             rtnStr &= Errors(i).ErrorText & vbCrLf
         Next
         Return rtnStr
+    End Function
+
+    Private Const FormulaError As String = "表达式只能含有 x、数字、运算符（+ - * / \ ^ Mod）、括号、逗号和 Math 的函数" & vbCrLf
+
+    ''' <summary>
+    ''' A formula is compiled and run in this process, so it may hold nothing but x, numbers, the
+    ''' arithmetic operators, brackets, commas and Math's functions, on one line: no statement, no
+    ''' string and no other member can get in.
+    ''' </summary>
+    Private Shared Function IsPureExpression(ByVal formula As String) As Boolean
+        Return Text.RegularExpressions.Regex.IsMatch(formula, "^([ \t0-9.,()+\-*/\\^]|\bx\b|\bMod\b|\bMath\.[a-z]+\b)*$", Text.RegularExpressions.RegexOptions.IgnoreCase)
     End Function
 
     ''' <summary>

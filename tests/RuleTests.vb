@@ -281,14 +281,19 @@ Public Class RuleTests
         Dim Rule As ComboList = Main.ComboListReplace
         Pick(Rule.Lines(0)(1), 2)
         Dim Said As New List(Of String)
-        OnDialog(Of FormMath)(Sub(f)
-                                  f.TextFormula.Text = "y*2"
-                                  OnMessage(DialogResult.Yes, Said)
-                                  f.ButtonOK.PerformClick()
-                              End Sub)
-        Pick(Rule.Lines(1)(0), 1)
-        Assert.Contains("'y' is not declared", Said.Single)
-        Assert.Equal(0, Rule.Lines(1)(0).SelectedIndex)
+        For Each Formula As String In {"Math.Sqr(x)", "x : x = 1"}
+            OnDialog(Of FormMath)(Sub(f)
+                                      f.TextFormula.Text = Formula
+                                      OnMessage(DialogResult.Yes, Said)
+                                      f.ButtonOK.PerformClick()
+                                  End Sub)
+            Pick(Rule.Lines(1)(0), 1)
+            Assert.Equal(0, Rule.Lines(1)(0).SelectedIndex)
+        Next
+        Assert.Contains("'Sqr' is not a member", Said(0))
+        Assert.Contains("只能含有", Said(1))
+        Assert.ThrowsAny(Of Exception)(Function() New CodeBlocks("x : x = 1", 1))
+        Assert.Equal("", CodeBlocks.TryCompile("Math.Max(x, 2) Mod 3 + x \ 2", 0))
         Main.Close()
     End Sub
 

@@ -52,10 +52,10 @@ Module ModuleChange
 
     Friend Sub RegularChange(ByRef Owner As FormMain)
         Dim NewNames() As String = GetNewNames(Owner)
-        ' Any repeated new name stops the whole run before anything is moved.
+        ' Any repeated new name, in any letter case, stops the whole run before anything is moved.
         For I As Integer = 0 To NewNames.Count - 2
             For J As Integer = I + 1 To NewNames.Count - 1
-                If NewNames(I) = NewNames(J) Then
+                If LCase(NewNames(I)) = LCase(NewNames(J)) Then
                     MsgBox("修改的文件名有重复，请修改后再开始改名！", MsgBoxStyle.OkOnly, "文件名重复")
                     Exit Sub
                 End If
@@ -73,7 +73,21 @@ Module ModuleChange
         Owner.ListFiles.ListViewItemSorter = Nothing
         Dim DOREGULAR As New DoRChange(AddressOf Do_RegularFileChange)
         Dim DO_NEXT As New NameChanged(AddressOf RegularChanged)
-        DOREGULAR.BeginInvoke(Owner, GetOldNames(Owner), GetNewNames(Owner), Owner.RadioFile.Checked, DO_NEXT, Nothing, Nothing)
+        DOREGULAR.BeginInvoke(Owner, GetOldNames(Owner), GetNewNames(Owner), Owner.RadioFile.Checked, DO_NEXT, AddressOf RegularEnded, Owner)
+    End Sub
+
+    ''' <summary>
+    ''' Ends the worker, whose state is the form: an error it threw is shown, and the form is given
+    ''' back.
+    ''' </summary>
+    Private Sub RegularEnded(ByVal Result As IAsyncResult)
+        Try
+            CType(CType(Result, Runtime.Remoting.Messaging.AsyncResult).AsyncDelegate, DoRChange).EndInvoke(Nothing, Nothing, Nothing, Result)
+        Catch ex As Exception
+            MsgBox("在改名时遇到错误：" & vbCrLf & ex.Message & vbCrLf & "操作已终止！", , "错误")
+            Dim Owner As FormMain = Result.AsyncState
+            Owner.BeginInvoke(New NameChanged(AddressOf RegularChanged), Owner)
+        End Try
     End Sub
 
     Private Sub RegularChanged(ByRef Owner As FormMain)
@@ -96,25 +110,37 @@ Module ModuleChange
 
         ' Every item is moved into the parent folder of the first item.
         Dim ParentFolder As String = GetP(OldNames(0), "\") & "\"
-        If IsFile Then
-            ' All items first move to numbered temporary names, so a new name equal to another
-            ' item's old name (such as swapping two names) cannot collide.
-            For I As Integer = 0 To OldNames.Count - 1
-                File.Move(OldNames(I), TempFolder & I.ToString)
-                OldNames(I) = TempFolder & I.ToString
+        Dim Origins() As String = OldNames.Clone
+        Try
+            If IsFile Then
+                ' All items first move to numbered temporary names, so a new name equal to another
+                ' item's old name (such as swapping two names) cannot collide.
+                For I As Integer = 0 To OldNames.Count - 1
+                    File.Move(OldNames(I), TempFolder & I.ToString)
+                    OldNames(I) = TempFolder & I.ToString
+                Next
+                For I As Integer = 0 To OldNames.Count - 1
+                    File.Move(OldNames(I), ParentFolder & NewNames(I))
+                Next
+            Else
+                For I As Integer = 0 To OldNames.Count - 1
+                    Directory.Move(OldNames(I), TempFolder & I.ToString)
+                    OldNames(I) = TempFolder & I.ToString
+                Next
+                For I As Integer = 0 To OldNames.Count - 1
+                    Directory.Move(OldNames(I), ParentFolder & NewNames(I))
+                Next
+            End If
+        Catch
+            ' A failed move leaves the items still in the temporary folder to go back to their old
+            ' names; the error is then handed on to RegularEnded.
+            For I As Integer = 0 To Origins.Count - 1
+                If File.Exists(TempFolder & I.ToString) Then File.Move(TempFolder & I.ToString, Origins(I))
+                If Directory.Exists(TempFolder & I.ToString) Then Directory.Move(TempFolder & I.ToString, Origins(I))
             Next
-            For I As Integer = 0 To OldNames.Count - 1
-                File.Move(OldNames(I), ParentFolder & NewNames(I))
-            Next
-        Else
-            For I As Integer = 0 To OldNames.Count - 1
-                Directory.Move(OldNames(I), TempFolder & I.ToString)
-                OldNames(I) = TempFolder & I.ToString
-            Next
-            For I As Integer = 0 To OldNames.Count - 1
-                Directory.Move(OldNames(I), ParentFolder & NewNames(I))
-            Next
-        End If
+            Directory.Delete(Left(TempFolder, TempFolder.Count - 1))
+            Throw
+        End Try
 
         ' The trailing "\" is dropped; the folder is empty by now, so it can be deleted.
         Directory.Delete(Left(TempFolder, TempFolder.Count - 1))

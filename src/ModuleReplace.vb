@@ -401,7 +401,7 @@ Module ModuleReplace
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
                     ' Typed text in the match-kind combo (SelectedIndex -1) is the literal string
                     ' to find.
-                    DelgLocal.BeginInvoke(Owner, FileNames, CType(Owner.ComboListReplace.Lines(0)(1), LimitCombo).Text, SelectData, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, CType(Owner.ComboListReplace.Lines(0)(1), LimitCombo).Text, SelectData, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
                 Case 0
                     '该汉字
                     Dim SelectData(.ComboCount - 1) As ChooseData
@@ -418,7 +418,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceDatas(AddressOf Replace0)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, SelectData, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, SelectData, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
 
                 Case 1
                     '该字母
@@ -436,7 +436,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceDatas(AddressOf Replace1)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, SelectData, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, SelectData, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
 
                 Case 2
                     '该数字
@@ -454,7 +454,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceDatas(AddressOf Replace2)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, SelectData, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, SelectData, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
 
                 Case 3
                     '字母(范围)
@@ -476,7 +476,7 @@ Module ModuleReplace
                     ' For ranges, the Tag of the match-kind combo carries the limits. Replace3
                     ' expects two Chars, Replace4 two Decimals and Replace7 the StrExtract
                     ' settings.
-                    DelgLocal.BeginInvoke(Owner, FileNames, DirectCast(Owner.ComboListReplace.Lines(0)(1).Tag, ChooseData).Data, SelectRange, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, DirectCast(Owner.ComboListReplace.Lines(0)(1).Tag, ChooseData).Data, SelectRange, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
                 Case 4
                     '数字(范围)
                     Dim SelectRange() As ChooseData
@@ -494,7 +494,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceRangeDatas(AddressOf Replace4)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, DirectCast(Owner.ComboListReplace.Lines(0)(1).Tag, ChooseData).Data, SelectRange, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, DirectCast(Owner.ComboListReplace.Lines(0)(1).Tag, ChooseData).Data, SelectRange, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
 
                 Case 5
                     '格式(包含)
@@ -521,7 +521,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceRangeDatas(AddressOf Replace5)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, FormatData, SelRange, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, FormatData, SelRange, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
                 Case 6
                     '格式(符合)
                     Dim SelRange() As ChooseData
@@ -543,7 +543,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceRangeDatas(AddressOf Replace6)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, FormatData, SelRange, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, FormatData, SelRange, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
                 Case 7
                     '字符(范围)
 
@@ -562,7 +562,7 @@ Module ModuleReplace
                     Next
                     Dim DelgLocal As New DoReplaceRangeDatas(AddressOf Replace7)
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
-                    DelgLocal.BeginInvoke(Owner, FileNames, DirectCast(Owner.ComboListReplace.Lines(0)(1).Tag, ChooseData).Data, SelRange, DlgtmpChangeName, Nothing, Nothing)
+                    DelgLocal.BeginInvoke(Owner, FileNames, DirectCast(Owner.ComboListReplace.Lines(0)(1).Tag, ChooseData).Data, SelRange, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
                 Case Else
             End Select
         End With
@@ -572,6 +572,20 @@ Module ModuleReplace
     Private Delegate Sub DoReplaceStr(ByRef Owner As FormMain, ByRef FileNames() As String, ByVal OldString As String, ByVal NewString() As ChooseData, ByVal CompleteCallBack As DoTmpChangeName)
     Private Delegate Sub DoReplaceDatas(ByRef Owner As FormMain, ByRef FileNames() As String, ByVal NewData() As ChooseData, ByVal CompleteCallBack As DoTmpChangeName)
     Private Delegate Sub DoReplaceRangeDatas(ByRef Owner As FormMain, ByRef FileNames() As String, ByVal SelectRange As Object, ByVal NewData() As ChooseData, ByVal CompleteCallBack As DoTmpChangeName)
+
+    ''' <summary>
+    ''' Ends a Replace routine, whose state is the form: an error it threw is shown, and the form is
+    ''' given back with the names as they were.
+    ''' </summary>
+    Private Sub ReplaceEnded(ByVal Result As IAsyncResult)
+        Try
+            CType(Result, Runtime.Remoting.Messaging.AsyncResult).AsyncDelegate.EndInvoke(Nothing, Nothing, Result)
+        Catch ex As Exception
+            MsgBox("在替换时遇到错误：" & vbCrLf & ex.Message & vbCrLf & "操作已终止！", , "错误")
+            Dim Owner As FormMain = Result.AsyncState
+            Owner.BeginInvoke(New Action(Sub() SetFormState(Owner, True)))
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Replaces each non-overlapping occurrence of OldString, scanning left to right, with the

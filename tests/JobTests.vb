@@ -223,6 +223,23 @@ Public Class JobTests
         Main.ButtonSaveChange.PerformClick()
         Assert.Contains("重复", Said.Single)
         Assert.Equal({"005.txt", "006.txt"}, Files(Folder))
+        Main.ListFiles.Items.Cast(Of ListViewItem).Single(Function(i) CStr(i.Tag).EndsWith("006.txt")).Checked = False
+        Type(Name(0), "006")
+        Run(Main, Main.LinkChangeCommon)
+        OnMessage(DialogResult.Yes)
+        Main.ButtonSaveChange.PerformClick()
+        Said.Clear()
+        OnMessage(DialogResult.OK, Said)
+        WaitIdle(Main)
+        Assert.Contains("改名时遇到错误", Said.Single)
+        Assert.Equal({"005.txt", "006.txt"}, Files(Folder))
+        GoTo_(Main, MakeFolder("a.txt", "b.TXT"))
+        Type(Name(0), "x")
+        Run(Main, Main.LinkChangeCommon)
+        Said.Clear()
+        OnMessage(DialogResult.OK, Said)
+        Main.ButtonSaveChange.PerformClick()
+        Assert.Contains("重复", Said.Single)
         Main.Close()
     End Sub
 
@@ -243,6 +260,18 @@ Public Class JobTests
         Main.ButtonSaveChange.PerformClick()
         WaitIdle(Main)
         Assert.Equal({"a3b5.txt"}, Files(Folder))
+        OnDialog(Of FormMath)(Sub(f)
+                                  f.TextFormula.Text = "30/(x-3)"
+                                  f.ButtonOK.PerformClick()
+                              End Sub)
+        Pick(Rule.Lines(1)(0), 0)
+        Pick(Rule.Lines(1)(0), 1)
+        Click(Main.LinkAll)
+        Dim Said As New List(Of String)
+        OnMessage(DialogResult.OK, Said)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Contains("替换时遇到错误", Said.Single)
+        Assert.Equal({"a3b5.txt"}, Names(Main.ListFiles))
         Main.Close()
     End Sub
 

@@ -131,8 +131,10 @@ Module Function1
     Friend Function ExchangeLetterAa(ByVal OData As Char) As String
         If IsMatch(OData, "a"c, "z"c) Then
             Return Chr(Asc(OData) - 32)
-        Else
+        ElseIf IsMatch(OData, "A"c, "Z"c) Then
             Return Chr(Asc(OData) + 32)
+        Else
+            Return OData
         End If
     End Function
 
@@ -179,6 +181,8 @@ Module Function1
                 TempStr += "Mb"
             Case 2
                 TempStr += "Gb"
+            Case 3
+                TempStr += "Tb"
         End Select
         Return TempStr
     End Function

@@ -60,7 +60,7 @@ Module ModuleChoose
     Private Function MatchAnd(ByRef FileName As String, ByRef Data() As ModuleInitial.ChooseData) As Boolean
         Dim bln As Boolean()
         ReDim bln(Data.Count - 1)
-        Dim bln2 As Boolean
+        Dim bln2(Data.Count - 1) As Boolean
         ' Each piece is looked for on its own at every position, in any order, and pieces may
         ' overlap. For example, the pieces "ab" and letter both tick at position 0 of "ab". A
         ' piece stays ticked once found. An empty name runs no positions, so it passes only when
@@ -99,17 +99,17 @@ Module ModuleChoose
                             bln(i) = True
                         Case 4
                             If IsMatch(FileName(pos), "0"c, "9"c) Then
-                                ' bln2 is set at a digit and cleared only at a non-digit, so
+                                ' bln2(i) is set at a digit and cleared only at a non-digit, so
                                 ' MatchNum is tried from the first digit of a run, not from inside
-                                ' it. bln2 is one flag shared by all pieces at a position.
-                                If Not bln2 Then
-                                    bln2 = True
+                                ' it. Each piece has its own flag, so every number piece tests the run.
+                                If Not bln2(i) Then
+                                    bln2(i) = True
                                     If MatchNum(FileName, pos, Data(i).Data.Data(0), Data(i).Data.Data(1)) Then
                                         bln(i) = True
                                     End If
                                 End If
                             Else
-                                bln2 = False
+                                bln2(i) = False
                             End If
                     End Select
                 End If
@@ -258,42 +258,43 @@ Module ModuleChoose
     Friend Function Choose7(ByRef FileName As String, ByRef Data() As ModuleInitial.ChooseData) As Boolean
         ' Employee True means the previous piece was Index 6. The current piece is then searched
         ' for forward from pos instead of being required exactly at pos.
-        Dim pos As Integer = 0, Employee As Boolean = False
+        Dim pos As Integer = 0, Employee As Boolean = False, Start As Integer
         Do
             If pos = FileName.Count Then Return False
+            Start = pos
             For i = 0 To Data.Count - 1
                 If Not Employee Then
                     Select Case Data(i).Index
                         Case -1
                             Dim s As String = DirectCast(Data(i).Data, String)
                             If Not MatchString(FileName, pos, s) Then
-                                pos += 1
-                                ' Continue Do here restarts at piece 0 from the failure position
-                                ' plus one, not from one past where this attempt began.
+                                pos = Start + 1
+                                ' Continue Do restarts at piece 0 one past where this attempt
+                                ' began; a first number piece skips the whole number it read.
                                 Continue Do
                             End If
                             pos += s.Count
                         Case 0
                             If Not IsChinese(FileName(pos)) Then
-                                pos += 1
+                                pos = Start + 1
                                 Continue Do
                             End If
                             pos += 1
                         Case 1
                             If Not IsMatch(FileName(pos), "a"c, "z"c) AndAlso Not IsMatch(FileName(pos), "A"c, "Z"c) Then
-                                pos += 1
+                                pos = Start + 1
                                 Continue Do
                             End If
                             pos += 1
                         Case 2
                             If Not IsMatch(FileName(pos), "0"c, "9"c) Then
-                                pos += 1
+                                pos = Start + 1
                                 Continue Do
                             End If
                             pos += 1
                         Case 3
                             If Not IsMatch(FileName(pos), DirectCast(Data(i).Data(0), Char), DirectCast(Data(i).Data(1), Char)) Then
-                                pos += 1
+                                pos = Start + 1
                                 Continue Do
                             End If
                             pos += 1
@@ -302,10 +303,10 @@ Module ModuleChoose
                             If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                                 pos += Match.Length
                             ElseIf Match.Num > -1 Then
-                                pos += Match.Length
+                                pos = If(i > 0, Start + 1, pos + Match.Length)
                                 Continue Do
                             Else
-                                pos += 1
+                                pos = Start + 1
                                 Continue Do
                             End If
                         Case 5
@@ -387,9 +388,9 @@ Module ModuleChoose
                         Exit Do
                     Loop
                 End If
-                ' Only the last piece may finish at or past the end of the name. Any earlier piece
-                ' finishing there means the rest cannot match.
-                If pos >= FileName.Count AndAlso i <> Data.Count - 1 Then Return False
+                ' No piece may run past the end of the name, and only the last may finish at it. Any
+                ' earlier piece finishing there means the rest cannot match.
+                If pos > FileName.Count OrElse (pos = FileName.Count AndAlso i <> Data.Count - 1) Then Return False
             Next
             ' Reaching here means every piece matched in one pass.
             Exit Do

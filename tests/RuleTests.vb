@@ -36,6 +36,16 @@ Public Class RuleTests
                                       f.UpDownTo.Value = 30
                                   End Sub)
         Assert.Equal({"b22.txt"}, TickBy(Of FormIncludeChoose)(Main, 1, 3, Sub(f) f.ComboListChoose.Lines(0)(0).SelectedIndex = 4))
+        Dim Range As Func(Of Integer, Integer, Action(Of FormScopeNum)) = Function(From, [To]) Sub(f)
+                                                                                                f.UpDownFrom.Value = From
+                                                                                                f.UpDownTo.Value = [To]
+                                                                                            End Sub
+        Assert.Equal({"a1.txt", "x9.txt"}, TickBy(Of FormIncludeChoose)(Main, 1, 1, Sub(f)
+                                                                                        OnDialog(Range(1, 9))
+                                                                                        f.ComboListChoose.Lines(0)(0).SelectedIndex = 4
+                                                                                        OnDialog(Range(0, 50))
+                                                                                        f.ComboListChoose.Lines(0).AddCombo(-1).SelectedIndex = 4
+                                                                                    End Sub))
         Main.Close()
     End Sub
 
@@ -73,6 +83,21 @@ Public Class RuleTests
                                                                       Pick(f.ComboListFormat.Lines(0).AddCombo(-1), 4)
                                                                   End Sub)
         Assert.Equal({"b22.txt"}, Ticks)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormatContainsTriesEveryStartAndStaysInsideTheName()
+        Dim Main As FormMain = Open(MakeFolder("ab1.txt", "k2w.txt", "k2wxy.txt"))
+        Assert.Equal({"ab1.txt", "k2w.txt", "k2wxy.txt"}, TickBy(Of FormFormat)(Main, 1, 7, Sub(f)
+                                                                                                 Pick(f.ComboListFormat.Lines(0)(0), 1)
+                                                                                                 Pick(f.ComboListFormat.Lines(0).AddCombo(-1), 2)
+                                                                                             End Sub))
+        OnDialog(Of FormStrLength)(Sub(f) f.UpDownNum.Value = 3)
+        Assert.Equal({"k2wxy.txt"}, TickBy(Of FormFormat)(Main, 1, 7, Sub(f)
+                                                                          Pick(f.ComboListFormat.Lines(0)(0), 2)
+                                                                          Pick(f.ComboListFormat.Lines(0)(1), 5)
+                                                                      End Sub))
         Main.Close()
     End Sub
 
@@ -157,6 +182,22 @@ Public Class RuleTests
         Pick(Rule.Lines(1)(0), 2)
         Run(Main, Main.LinkReplaceReplace)
         Assert.Equal("aBCd05x0022y40.txt", Main.ListFiles.Items(0).Text)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SwapCaseLeavesWhatIsNoLetter()
+        Dim Main As FormMain = Open(MakeFolder("a_B.txt"))
+        Dim Rule As ComboList = Main.ComboListReplace
+        Rule.Lines(0)(0).SelectedIndex = 1
+        OnDialog(Of FormScopeLetter)(Sub(f)
+                                         f.ComboFrom.SelectedItem = "A"c
+                                         f.ComboTo.SelectedItem = "z"c
+                                     End Sub)
+        Pick(Rule.Lines(0)(1), 3)
+        Pick(Rule.Lines(1)(0), 3)
+        Run(Main, Main.LinkReplaceReplace)
+        Assert.Equal("A_b.txt", Main.ListFiles.Items(0).Text)
         Main.Close()
     End Sub
 

@@ -511,8 +511,10 @@ Module ModuleClassify
             ' is re-enabled.
             GoTo 100
         End Try
-        ' There is one gap per distinct value after the first in sorted order, hence Count - 2 as
-        ' the upper bound. Slot m holds the gap between keys m and m + 1.
+        ' With nothing selected there is nothing to group. There is one gap per distinct value
+        ' after the first in sorted order, hence Count - 2 as the upper bound. Slot m holds the gap
+        ' between keys m and m + 1.
+        If Ddic.Count = 0 Then GoTo 100
         ReDim TimeDif(Ddic.Count - 2)
         m = -1
         For Each de In Ddic
@@ -649,6 +651,7 @@ Module ModuleClassify
             GoTo 100
 
         End Try
+        If Ddic.Count = 0 Then GoTo 100
         ReDim TimeDif(Ddic.Count - 2)
         m = -1
         For Each de In Ddic
@@ -742,6 +745,7 @@ Module ModuleClassify
                 Ddic(dTime).Add(h)
             End If
         Next
+        If Ddic.Count = 0 Then GoTo 100
         ReDim TimeDif(Ddic.Count - 2)
         m = -1
         For Each de In Ddic
@@ -802,6 +806,7 @@ Module ModuleClassify
                 Call DoClassifyEX(RootNode, GetP(FileNames(0), "\"), IsFile, IsMove)
             End If
         End If
+100:
         Owner.BeginInvoke(CompleteCallBack, Owner)
     End Sub
 

@@ -531,6 +531,11 @@ Public Class RuleTests
         OnDialog(Of FormClassifyInf)(Sub(f) f.ButtonOK.PerformClick())
         Run(Main, Main.LinkClassify)
         Assert.Equal({"20210505", "20210505/a.txt", "20210505/b.txt", "20210505/c.txt"}, Files(Folder))
+        For Each Item As ListViewItem In Main.ListFiles.Items
+            Item.Checked = False
+        Next
+        Run(Main, Main.LinkClassify)
+        Assert.Equal(4, Files(Folder).Length)
         Main.Close()
     End Sub
 

@@ -100,6 +100,7 @@ Public Class FormMain
         FoldList = New Dictionary(Of String, ListViewItem)
 
         Dim Root As String = e.Argument
+        e.Result = Root
         Dim Folds As ArrayList
         Dim Count As Integer = 0
         Try
@@ -143,15 +144,22 @@ Public Class FormMain
     End Sub
 
     Private Sub BackFolder_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackFolder.RunWorkerCompleted
+        ' A load asked for while this one ran, of another folder, starts now on a cleared list.
+        If e.Result <> TextPath.Tag Then
+            ListFolder.Items.Clear()
+            BackFolder.RunWorkerAsync(TextPath.Tag)
+            Exit Sub
+        End If
         ListFolder.Refresh()
-        PictureWait.Visible = False
+        ' The wait picture stays while the file list is still loading.
+        PictureWait.Visible = BackFile.IsBusy
         ' The sorter is set only after loading, so items added during loading are not sorted one
         ' at a time.
         ListFolder.ListViewItemSorter = LSorter0
         ' The watcher is pointed at the folder and enabled only once both maps are filled, so its
         ' events can find their items. The watcher does not include subdirectories, so only direct
-        ' children are followed.
-        Watcher.Path = TextPath.Text
+        ' children are followed. The folder is the one accepted, not text still being typed.
+        Watcher.Path = TextPath.Tag
         Watcher.EnableRaisingEvents = True
     End Sub
 
@@ -160,6 +168,7 @@ Public Class FormMain
         FileList = New Dictionary(Of String, ListViewItem)
 
         Dim Root As String = DirectCast(e.Argument, GetFileData).Root
+        e.Result = e.Argument
         Dim IsFile As Boolean = DirectCast(e.Argument, GetFileData).IsFile
         Dim Files As ArrayList = ArrayList.Synchronized(New ArrayList)
         Dim Count As Integer = 0
@@ -231,10 +240,16 @@ Public Class FormMain
     End Sub
 
     Private Sub BackFile_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackFile.RunWorkerCompleted
+        ' As for folders, a load asked for meanwhile, of another folder or kind, starts now.
+        If e.Result.Root <> TextPath.Tag OrElse e.Result.IsFile <> RadioFile.Checked Then
+            ListFiles.Items.Clear()
+            BackFile.RunWorkerAsync(New GetFileData With {.Root = TextPath.Tag, .IsFile = RadioFile.Checked})
+            Exit Sub
+        End If
         ListFiles.Refresh()
-        PictureWait.Visible = False
+        PictureWait.Visible = BackFolder.IsBusy
         ListFiles.ListViewItemSorter = LSorter0
-        Watcher.Path = TextPath.Text
+        Watcher.Path = TextPath.Tag
         Watcher.EnableRaisingEvents = True
     End Sub
 

@@ -70,9 +70,11 @@ Module ModuleInitial
             .PictureWait.Visible = True
             ' Watching stays off while the list is rebuilt in the background.
             .Watcher.EnableRaisingEvents = False
+            ' A worker still busy with an earlier load goes on, and its completion starts this load
+            ' when the folder in TextPath.Tag is another.
+            If .BackFolder.IsBusy Then Exit Sub
             .ListFolder.Items.Clear()
             .ListFolder.ListViewItemSorter = Nothing
-            ' RunWorkerAsync throws if this worker is still busy with an earlier load.
             .BackFolder.RunWorkerAsync(Root)
         End With
     End Sub
@@ -81,10 +83,12 @@ Module ModuleInitial
             If Root.Count = 2 OrElse Root = "" Then Root = Root & IO.Path.DirectorySeparatorChar
             .Watcher.EnableRaisingEvents = False
             .PictureWait.Visible = True
+            .ButtonSaveChange.Enabled = False
+            ' As for folders, a busy worker's completion starts this load when it differs.
+            If .BackFile.IsBusy Then Exit Sub
             .ListFiles.Items.Clear()
             .ListFiles.ListViewItemSorter = Nothing
             .BackFile.RunWorkerAsync(New GetFileData With {.Root = Root, .IsFile = Owner.RadioFile.Checked})
-            .ButtonSaveChange.Enabled = False
         End With
     End Sub
 End Module

@@ -40,6 +40,15 @@ Public Class JobTests
         WaitIdle(Main)
         Assert.Equal("/", Main.TextPath.Text)
         Assert.Contains("tmp", Names(Main.ListFolder))
+        For Each Typed As String In {Path.Combine(Folder, "sub"), Folder}
+            Main.TextPath.Text = Typed
+            Raise(Main.TextPath, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Enter)))
+        Next
+        Main.TextPath.Text = "/tmp"
+        WaitIdle(Main)
+        Assert.Equal({"a.txt"}, Names(Main.ListFiles))
+        Assert.Equal({"sub"}, Names(Main.ListFolder))
+        Assert.Equal(Folder, Main.Watcher.Path)
         Main.Close()
     End Sub
 

@@ -42,9 +42,10 @@ Public Class FormMain
     ''' </summary>
     Private Sub WatcherFile_Changed(ByVal sender As Object, ByVal e As FileSystemEventArgs) Handles Watcher.Changed
         ' A size change is shown only in file mode, because folder mode has no size column. The
-        ' lookup uses the full path, which is the key every item is stored under.
+        ' lookup uses the full path, which is the key every item is stored under; a path a reload
+        ' has not listed (yet) is passed over.
         If File.Exists(e.FullPath) Then
-            If RadioFile.Checked Then
+            If RadioFile.Checked AndAlso FileList.ContainsKey(e.FullPath) Then
                 FileList(e.FullPath).SubItems(1).Text = TransformLength(New System.IO.FileInfo(e.FullPath).Length)
             End If
         End If
@@ -80,12 +81,12 @@ Public Class FormMain
         ' The file/folder split matches Created: a folder is re-keyed in the folder list, and also
         ' in the main list when that list shows folders.
         If File.Exists(e.FullPath) Then
-            If RadioFile.Checked Then
+            If RadioFile.Checked AndAlso FileList.ContainsKey(e.OldFullPath) Then
                 ReNameFileItem(e.OldFullPath, e.FullPath)
             End If
         Else
-            ReNameFoldItem(e.OldFullPath, e.FullPath)
-            If Not RadioFile.Checked Then
+            If FoldList.ContainsKey(e.OldFullPath) Then ReNameFoldItem(e.OldFullPath, e.FullPath)
+            If Not RadioFile.Checked AndAlso FileList.ContainsKey(e.OldFullPath) Then
                 ReNameFileItem(e.OldFullPath, e.FullPath)
             End If
         End If
@@ -368,23 +369,30 @@ Public Class FormMain
             End If
         Next
 
-        If RadioFile.Checked Then
-            ' The target is built from the path box text plus the new label. An existing entry
-            ' with that name cancels the edit instead of overwriting it.
-            If Not File.Exists(TextPath.Text & "\" & e.Label) Then
-                ' The item's Tag and map key are not changed here. The watcher's Renamed event
-                ' updates them once the move lands on disk.
-                File.Move(ListFiles.Items.Item(e.Item).Tag, TextPath.Text & "\" & e.Label)
+        Try
+            If RadioFile.Checked Then
+                ' The target is built from the path box text plus the new label. An existing entry
+                ' with that name cancels the edit instead of overwriting it.
+                If Not File.Exists(TextPath.Text & "\" & e.Label) Then
+                    ' The item's Tag and map key are not changed here. The watcher's Renamed event
+                    ' updates them once the move lands on disk.
+                    File.Move(ListFiles.Items.Item(e.Item).Tag, TextPath.Text & "\" & e.Label)
+                Else
+                    e.CancelEdit = True
+                End If
             Else
-                e.CancelEdit = True
+                If Not Directory.Exists(TextPath.Text & "\" & e.Label) Then
+                    Directory.Move(ListFiles.Items.Item(e.Item).Tag, TextPath.Text & "\" & e.Label)
+                Else
+                    e.CancelEdit = True
+                End If
             End If
-        Else
-            If Not Directory.Exists(TextPath.Text & "\" & e.Label) Then
-                Directory.Move(ListFiles.Items.Item(e.Item).Tag, TextPath.Text & "\" & e.Label)
-            Else
-                e.CancelEdit = True
-            End If
-        End If
+        Catch ex As Exception
+            ' A move the disk refuses, such as onto a folder of that name or of a locked file,
+            ' keeps the old name.
+            MsgBox("改名时发生错误：" & vbCrLf & ex.Message, , "错误")
+            e.CancelEdit = True
+        End Try
     End Sub
 #Region "复制粘贴"
     Private Sub ListFiles_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListFiles.MouseUp

@@ -16,6 +16,7 @@ Public Class FormRegex
             If MsgBox("正则表达式为空，退出本窗口吗？", MsgBoxStyle.YesNo, "未填写") = MsgBoxResult.Yes Then
                 CallCom.SelectedIndex = 0
                 Me.Close()
+                Exit Sub
             Else
                 Exit Sub
             End If
@@ -29,6 +30,7 @@ Public Class FormRegex
             If MsgBox("正则表达式错误！" & vbCrLf & ex.Message & vbCrLf & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then
                 CallCom.SelectedIndex = 0
                 Me.Close()
+                Exit Sub
             Else
                 Exit Sub
             End If

@@ -94,6 +94,8 @@ Public Class LimitCombo
             IsOwnerChange = True
             Me.ForeColor = Me.SelectItemColor
         End If
+        ' A color that was already set raises no change, so the flag is cleared here too.
+        IsOwnerChange = False
     End Sub
 #End Region
 

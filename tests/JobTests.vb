@@ -117,7 +117,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub RenameOneEntryByItsLabel()
-        Dim Folder As String = MakeFolder("a.txt", "b.txt")
+        Dim Folder As String = MakeFolder("a.txt", "b.txt", "d/")
         Dim Main As FormMain = Open(Folder)
         Dim Edit As Func(Of String, Boolean) =
             Function(Label)
@@ -125,6 +125,10 @@ Public Class JobTests
                 Raise(Main.ListFiles, "OnAfterLabelEdit", e)
                 Return e.CancelEdit
             End Function
+        Dim Said As New List(Of String)
+        OnMessage(DialogResult.OK, Said)
+        Assert.True(Edit("d"))
+        Assert.Contains("改名时发生错误", Said.Single)
         Assert.Equal({True, True, False}, {Edit("c?.txt"), Edit("b.txt"), Edit("c.txt")})
         Assert.True(File.Exists(Path.Combine(Folder, "c.txt")))
         Assert.False(File.Exists(Path.Combine(Folder, "a.txt")))

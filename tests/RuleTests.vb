@@ -102,6 +102,29 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ARegexLeftEmptyOrWrongKeepsTheSavedOne()
+        Dim Main As FormMain = Open(MakeFolder("a.txt", "b.log"))
+        Dim Box As ComboBox = Main.ComboListCommon.Lines(0)(1)
+        Assert.Equal({"a.txt"}, TickBy(Of FormRegex)(Main, 0, 9, Sub(f)
+                                                                     f.TextRegex.Text = "txt$"
+                                                                     f.ButtonOK.PerformClick()
+                                                                 End Sub))
+        For Each Pattern As String In {"", "("}
+            OnDialog(Of FormRegex)(Sub(f)
+                                       f.TextRegex.Text = Pattern
+                                       OnMessage(DialogResult.Yes)
+                                       f.ButtonOK.PerformClick()
+                                   End Sub)
+            Box.SelectedIndex = 0
+            Box.SelectedIndex = 9
+            WaitFor(Function() Application.OpenForms.OfType(Of FormRegex).Count = 0)
+            Assert.Equal(0, Box.SelectedIndex)
+            Assert.Equal("txt$", DirectCast(Box.Tag, ChooseData).Data)
+        Next
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyExtensionMatchesNoGroup()
         Dim Main As FormMain = Open(MakeFolder("readme", "a.txt"))
         Dim Txt As Action(Of FormIncludeChoose) = Sub(f) f.ComboListChoose.Lines(0)(0).Text = "txt"

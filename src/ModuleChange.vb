@@ -138,12 +138,11 @@ Module ModuleChange
                 If File.Exists(TempFolder & I.ToString) Then File.Move(TempFolder & I.ToString, Origins(I))
                 If Directory.Exists(TempFolder & I.ToString) Then Directory.Move(TempFolder & I.ToString, Origins(I))
             Next
-            Directory.Delete(Left(TempFolder, TempFolder.Count - 1))
             Throw
+        Finally
+            ' The trailing "\" is dropped; the folder is empty by now, so it can be deleted.
+            Directory.Delete(Left(TempFolder, TempFolder.Count - 1))
         End Try
-
-        ' The trailing "\" is dropped; the folder is empty by now, so it can be deleted.
-        Directory.Delete(Left(TempFolder, TempFolder.Count - 1))
 
         ' The callback changes controls, so it is sent to the form's thread.
         Owner.BeginInvoke(CompleteCallBack, Owner)

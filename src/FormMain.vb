@@ -243,8 +243,7 @@ Public Class FormMain
     Private Sub BackFile_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackFile.RunWorkerCompleted
         ' As for folders, a load asked for meanwhile, of another folder or kind, starts now.
         If e.Result.Root <> TextPath.Tag OrElse e.Result.IsFile <> RadioFile.Checked Then
-            ListFiles.Items.Clear()
-            BackFile.RunWorkerAsync(New GetFileData With {.Root = TextPath.Tag, .IsFile = RadioFile.Checked})
+            ReFreshList(Me, TextPath.Tag)
             Exit Sub
         End If
         ListFiles.Refresh()

@@ -101,7 +101,8 @@ Module ModuleChoose
                             If IsMatch(FileName(pos), "0"c, "9"c) Then
                                 ' bln2(i) is set at a digit and cleared only at a non-digit, so
                                 ' MatchNum is tried from the first digit of a run, not from inside
-                                ' it. Each piece has its own flag, so every number piece tests the run.
+                                ' it. Each piece has its own flag, so every number piece tests
+                                ' the run.
                                 If Not bln2(i) Then
                                     bln2(i) = True
                                     If MatchNum(FileName, pos, Data(i).Data.Data(0), Data(i).Data.Data(1)) Then

@@ -86,9 +86,9 @@ Public Class ComboLine
     Private RemoveLineButton As Button
 
     Public DefaultComboItems As New List(Of String)
-    Public DefualtDropDownStyle As ComboBoxStyle = ComboBoxStyle.DropDown
-    Public DefualtForbiddenString As List(Of Char)
-    Public DefualtToolTipText As String
+    Public DefaultDropDownStyle As ComboBoxStyle = ComboBoxStyle.DropDown
+    Public DefaultForbiddenString As List(Of Char)
+    Public DefaultToolTipText As String
     ''' <summary>
     ''' A right click on a box opens the owner's ContextComboEdit while this is on.
     ''' </summary>
@@ -132,9 +132,9 @@ Public Class ComboLine
     ''' </summary>
     Public Function InsertCombo(ByVal BeforeIndex As Integer, ByVal SelectedIndex As Integer) As LimitCombo
         Dim Cmb As New LimitCombo
-        Cmb.DropDownStyle = DefualtDropDownStyle
-        If DefualtForbiddenString IsNot Nothing Then Cmb.ForbiddenString = DefualtForbiddenString
-        Cmb.ToolTipText = DefualtToolTipText
+        Cmb.DropDownStyle = DefaultDropDownStyle
+        If DefaultForbiddenString IsNot Nothing Then Cmb.ForbiddenString = DefaultForbiddenString
+        Cmb.ToolTipText = DefaultToolTipText
         Cmb.Items.AddRange(DefaultComboItems.ToArray)
         Cmb.Size = New Size(ComboWidth, ComboList.ComboHeight)
         AddHandler Cmb.TextChanged, Sub(s As Object, e As EventArgs) Owner.CmbTextChanged(PosOf(s), e)

@@ -8,7 +8,7 @@ Public Class FormFormat
     ''' True while a range dialog is open, so Deactivate does not close this form when the modal
     ''' dialog takes focus. It also stops re-entry.
     ''' </summary>
-    Private IsGettingInfomation As Boolean = False
+    Private IsGettingInformation As Boolean = False
 
     Public Sub New(ByRef CallCombo As ComboBox)
         InitializeComponent()
@@ -19,7 +19,7 @@ Public Class FormFormat
     ''' Closes on losing focus, the way a drop-down does.
     ''' </summary>
     Private Sub FormFormat_Deactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Deactivate
-        If Not IsGettingInfomation Then
+        If Not IsGettingInformation Then
             Me.Close()
         End If
     End Sub
@@ -81,10 +81,10 @@ Public Class FormFormat
 
     Private Sub ComboListFormat_Combo_DropDownClosed(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListFormat.Combo_DropDownClosed
         ' Setting Text below can raise TextChanged, which calls back into this handler.
-        If IsGettingInfomation Then
+        If IsGettingInformation Then
             Exit Sub
         End If
-        IsGettingInfomation = True
+        IsGettingInformation = True
         ' When an item is selected, the shown text is reset to that item's text.
         If CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex > -1 AndAlso sender.Lin.Combos(sender.Ind).SelectedItem <> (CType(sender.Lin.Combos(sender.Ind), ComboBox).Text) Then
             CType(sender.Lin.Combos(sender.Ind), ComboBox).Text = CType(sender.Lin.Combos(sender.Ind).SelectedItem, String)
@@ -104,7 +104,7 @@ Public Class FormFormat
                 tmpfrm.ShowDialog(Me)
         End Select
         Me.ComboListFormat.Refresh()
-        IsGettingInfomation = False
+        IsGettingInformation = False
     End Sub
 
     Private Sub ComboListFormat_Combo_TextChanged(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListFormat.Combo_TextChanged

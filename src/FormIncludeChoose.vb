@@ -71,7 +71,7 @@ Public Class FormIncludeChoose
     ''' The item order fixes indices 0 to 4, which Load and FormClosing match on.
     ''' </summary>
     Private Sub ComboListChoose_Line_Add(ByRef sender As ComboLine, ByVal e As System.EventArgs) Handles ComboListChoose.Line_Add
-        sender.DefualtForbiddenString = ModuleInitial.ForbiddenString
+        sender.DefaultForbiddenString = ModuleInitial.ForbiddenString
         sender.EnableAddLineButton = True
         sender.EnableRemoveLineButton = True
         sender.DefaultComboItems.Add("汉字")

@@ -16,7 +16,7 @@ Public Class FormMain
     Friend LSorter1 As New ListViewSubItemComparerFileLength
 
 #Region "常量"
-    Dim IsGettingInfomation As Boolean
+    Dim IsGettingInformation As Boolean
 #End Region
 #Region "主窗口控件和事件"
     '初始化
@@ -70,10 +70,10 @@ Public Class FormMain
         ' After a delete the path no longer exists, so the kind of entry cannot be tested on disk.
         ' Removal goes by which map holds the path, and a folder can sit in both.
         If FoldList.ContainsKey(e.FullPath) Then
-            DelectFoldItem(e.FullPath)
+            DeleteFoldItem(e.FullPath)
         End If
         If FileList.ContainsKey(e.FullPath) Then
-            DelectFileItem(e.FullPath)
+            DeleteFileItem(e.FullPath)
         End If
     End Sub
 
@@ -461,8 +461,8 @@ Public Class FormMain
         ' This guard is shared by the Common, Replace and Classify handlers. Dialogs opened below
         ' change combo values, which raise these events again, and those nested calls return at
         ' once while the flag is set.
-        If IsGettingInfomation Then Exit Sub
-        IsGettingInfomation = True
+        If IsGettingInformation Then Exit Sub
+        IsGettingInformation = True
 
         Select Case sender.Lin.Index
             Case 0
@@ -553,7 +553,7 @@ Public Class FormMain
                 End If
         End Select
 
-        IsGettingInfomation = False
+        IsGettingInformation = False
     End Sub
 
     Private Sub ComboListCommon_Combo_Removing(ByRef sender As ComboList.ComboPos, ByRef Cancel As Boolean) Handles ComboListCommon.Combo_Removing
@@ -576,8 +576,8 @@ Public Class FormMain
 #End Region
 #Region "tabpage1"
     Private Sub ComboListReplace_Combo_DropDownClosed(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListReplace.Combo_DropDownClosed
-        If IsGettingInfomation Then Exit Sub
-        IsGettingInfomation = True
+        If IsGettingInformation Then Exit Sub
+        IsGettingInformation = True
 
         ' When a listed item is chosen, Text is forced to match it, because an editable combo can
         ' still show typed text. Checks that read Text, such as HaveNullCombo, depend on this.
@@ -701,7 +701,7 @@ Public Class FormMain
         End Select
 
         ComboListReplace.Refresh()
-        IsGettingInfomation = False
+        IsGettingInformation = False
     End Sub
 
     Private Sub ComboListReplace_Combo_TextChanged(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListReplace.Combo_TextChanged
@@ -784,7 +784,7 @@ Public Class FormMain
         End Select
     End Sub
 
-    Private Sub ComboExtractChoosse2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboExtractChoose2.SelectedIndexChanged
+    Private Sub ComboExtractChoose2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboExtractChoose2.SelectedIndexChanged
         Select Case ComboExtractChoose2.SelectedIndex
             Case 1
                 Dim ItFix As New FormIncludeChoose(ComboExtractChoose2)
@@ -875,18 +875,18 @@ Public Class FormMain
             .Lines(1).DefaultComboItems.Clear()
             .Lines(2).Clear()
             .Lines(2).DefaultComboItems.Clear()
-            .Lines(0).DefualtToolTipText = ""
-            .Lines(1).DefualtToolTipText = ""
-            .Lines(2).DefualtToolTipText = ""
+            .Lines(0).DefaultToolTipText = ""
+            .Lines(1).DefaultToolTipText = ""
+            .Lines(2).DefaultToolTipText = ""
 
             Select Case ComboClassifyType1.SelectedIndex
                 Case 0
 
                     Select Case ComboClassifyType2.SelectedIndex
                         Case 0
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = True
                             .Lines(1).EnableContextMenu = False
                             .Lines(2).EnableContextMenu = True
@@ -894,21 +894,21 @@ Public Class FormMain
                             For Each Str As String In ChooseTypeStr
                                 .Lines(0).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             DirectCast(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
                             For Each Str As String In Classify_ReName_Str
                                 .Lines(2).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
                             DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case 1
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = True
 
                             For Each Str As String In Classify_ReName_Str
                                 .Lines(0).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(0).DefualtToolTipText = RenameFileToolTip
+                            .Lines(0).DefaultToolTipText = RenameFileToolTip
                             DirectCast(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
 
                             Dim ItFix As New FormScopeStr(ComboClassifyType2)
@@ -916,9 +916,9 @@ Public Class FormMain
                             ' form.
                             ItFix.ShowDialog(sender)
                         Case 2
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = False
                             .Lines(1).EnableContextMenu = True
                             .Lines(2).EnableContextMenu = True
@@ -936,23 +936,23 @@ Public Class FormMain
                                 DirectCast(.Lines(0)(1), ComboBox).Items.Add(DInf)
                             Next
                             DirectCast(.Lines(0)(1), ComboBox).SelectedIndex = 8
-                            .Lines(0)(1).ToolTipText = SensiToopTip
+                            .Lines(0)(1).ToolTipText = SensiToolTip
 
                             For Each Str As String In Classify_ReNameDate_Str
                                 .Lines(1).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             For Each Str As String In Classify_ReName_Str
                                 .Lines(2).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
 
                             .Lines(1).AddCombo(-1)
                             DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case 3
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = False
                             .Lines(1).EnableContextMenu = True
                             .Lines(2).EnableContextMenu = True
@@ -962,23 +962,23 @@ Public Class FormMain
                                 DirectCast(.Lines(0)(0), ComboBox).Items.Add(DInf)
                             Next
                             DirectCast(.Lines(0)(0), ComboBox).SelectedIndex = 8
-                            .Lines(0)(0).ToolTipText = SensiToopTip
+                            .Lines(0)(0).ToolTipText = SensiToolTip
 
                             For Each Str As String In Classify_ReNameFileLength_Str
                                 .Lines(1).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             For Each Str As String In Classify_ReName_Str
                                 .Lines(2).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
 
                             .Lines(1).AddCombo(-1)
                             DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case 4
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = False
                             .Lines(1).EnableContextMenu = True
                             .Lines(2).EnableContextMenu = True
@@ -988,16 +988,16 @@ Public Class FormMain
                                 DirectCast(.Lines(0)(0), ComboBox).Items.Add(DInf)
                             Next
                             DirectCast(.Lines(0)(0), ComboBox).SelectedIndex = 8
-                            .Lines(0)(0).ToolTipText = SensiToopTip
+                            .Lines(0)(0).ToolTipText = SensiToolTip
 
                             For Each Str As String In Classify_ReNameNameLength_Str
                                 .Lines(1).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             For Each Str As String In Classify_ReName_Str
                                 .Lines(2).DefaultComboItems.Add(Str)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
 
                             .Lines(1).AddCombo(-1)
                             DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
@@ -1007,8 +1007,8 @@ Public Class FormMain
     End Sub
 
     Private Sub ComboListClassify_Combo_Add(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListClassify.Combo_Add
-        If IsGettingInfomation Then Exit Sub
-        IsGettingInfomation = True
+        If IsGettingInformation Then Exit Sub
+        IsGettingInformation = True
 
         '移动时同时增加重命名方式
         Select Case ComboClassifyType1.SelectedIndex
@@ -1022,12 +1022,12 @@ Public Class FormMain
                 End Select
         End Select
 
-        IsGettingInfomation = False
+        IsGettingInformation = False
     End Sub
 
     Private Sub ComboListClassify_Combo_Removed(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListClassify.Combo_Removed
-        If IsGettingInfomation Then Exit Sub
-        IsGettingInfomation = True
+        If IsGettingInformation Then Exit Sub
+        IsGettingInformation = True
 
         '移动时同时删除重命名方式
         Select Case ComboClassifyType1.SelectedIndex
@@ -1041,12 +1041,12 @@ Public Class FormMain
                 End Select
         End Select
 
-        IsGettingInfomation = False
+        IsGettingInformation = False
     End Sub
 
     Private Sub ComboListClassify_Combo_IndexChanged(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListClassify.Combo_IndexChanged
-        If IsGettingInfomation Then Exit Sub
-        IsGettingInfomation = True
+        If IsGettingInformation Then Exit Sub
+        IsGettingInformation = True
 
         Select Case ComboClassifyType1.SelectedIndex
             Case 0
@@ -1144,7 +1144,7 @@ Public Class FormMain
         End Select
 
 
-        IsGettingInfomation = False
+        IsGettingInformation = False
     End Sub
 
     Private Sub ComboListClassify_Combo_Removing(ByRef sender As ComboList.ComboPos, ByRef Cancel As Boolean) Handles ComboListClassify.Combo_Removing
@@ -1194,7 +1194,7 @@ Public Class FormMain
     End Sub
 
     '删除目录
-    Private Sub DelectFoldItem(ByRef FileName As String)
+    Private Sub DeleteFoldItem(ByRef FileName As String)
         ' The item is removed from the view first, then from the map.
         FoldList(FileName).Remove()
         FoldList.Remove(FileName)
@@ -1225,7 +1225,7 @@ Public Class FormMain
     End Sub
 
     '删除文件
-    Private Sub DelectFileItem(ByRef FileName As String)
+    Private Sub DeleteFileItem(ByRef FileName As String)
         FileList(FileName).Remove()
         FileList.Remove(FileName)
     End Sub

@@ -84,7 +84,7 @@ Public Class FormScopeStr
             End If
             ' Restoring ran with the handlers muted, so visibility and enabling are applied here
             ' in one pass.
-            MainControler()
+            MainController()
         End If
         IsGettingInformation = False
     End Sub
@@ -225,7 +225,7 @@ Public Class FormScopeStr
         UpDownTo.Minimum = UpDownFrom.Value
     End Sub
 
-    Private Sub MainControler()
+    Private Sub MainController()
         EnableFrom(True)
         EnableTo(True)
 

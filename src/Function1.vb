@@ -5,7 +5,7 @@ Module Function1
     Friend DateTypeStr() As String = New String() {"创建日期", "最后更改日期", "最后访问日期"}
     Friend RenameFileToolTip As String = "文件重命名数据，右键单击可添加、删除项"
     Friend RenameFoldToolTip As String = "目录命名数据，右键单击可添加、删除项"
-    Friend SensiToopTip As String = "敏感度，如分类不合意可调整以满足需要"
+    Friend SensiToolTip As String = "敏感度，如分类不合意可调整以满足需要"
 
 #Region "Get"
     ''' <summary>

@@ -83,9 +83,9 @@ Module ModuleClassify
         With Owner
             ' DoClassify reads Lines(0), Lines(1) and Lines(2), so these three lines must exist.
             .ComboListClassify.Lines.IntervalValue = 6
-            .ComboListClassify.Lines.Add.DefualtForbiddenString = ForbiddenString
-            .ComboListClassify.Lines.Add.DefualtForbiddenString = ForbiddenString
-            .ComboListClassify.Lines.Add.DefualtForbiddenString = ForbiddenString
+            .ComboListClassify.Lines.Add.DefaultForbiddenString = ForbiddenString
+            .ComboListClassify.Lines.Add.DefaultForbiddenString = ForbiddenString
+            .ComboListClassify.Lines.Add.DefaultForbiddenString = ForbiddenString
             .ComboClassifyType1.SelectedIndex = 0
             .ComboClassifyAction.SelectedIndex = 0
         End With

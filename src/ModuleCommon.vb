@@ -6,7 +6,7 @@ Module ModuleCommon
             Dim TypeLine As ComboLine = .Lines.Add
             Dim NameLine As ComboLine = .Lines.Add
             With TypeLine
-                .DefualtDropDownStyle = ComboBoxStyle.DropDownList
+                .DefaultDropDownStyle = ComboBoxStyle.DropDownList
                 .EnableContextMenu = False
                 ' This combo is left empty here. RefreshCommon fills it with the file or folder
                 ' list for the current mode.
@@ -20,8 +20,8 @@ Module ModuleCommon
             With NameLine
                 ' These defaults apply to combos added to the name line later, including those
                 ' created in RefreshCommon.
-                .DefualtForbiddenString = ModuleInitial.ForbiddenString
-                .DefualtToolTipText = RenameFileToolTip
+                .DefaultForbiddenString = ModuleInitial.ForbiddenString
+                .DefaultToolTipText = RenameFileToolTip
             End With
         End With
     End Sub

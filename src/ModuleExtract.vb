@@ -32,8 +32,8 @@ Module ModuleExtract
                 For Each Str As String In Extract_ReName_Str
                     .DefaultComboItems.Add(Str)
                 Next
-                .DefualtForbiddenString = ForbiddenString
-                .DefualtToolTipText = RenameFileToolTip
+                .DefaultForbiddenString = ForbiddenString
+                .DefaultToolTipText = RenameFileToolTip
                 .AddCombo(0)
             End With
             .ComboExtractRange.SelectedIndex = 0

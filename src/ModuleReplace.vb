@@ -42,7 +42,7 @@ Module ModuleReplace
             Dim CommonRow1 As ComboLine = .ComboListReplace.Lines.Add
             With CommonRow1
                 .EnableContextMenu = False
-                .DefualtForbiddenString = ForbiddenString
+                .DefaultForbiddenString = ForbiddenString
                 ' A drop-down list, so the part choice is always one of the listed indices, never
                 ' free text.
                 .AddCombo(-1).DropDownStyle = ComboBoxStyle.DropDownList '设置为下拉列表
@@ -53,8 +53,8 @@ Module ModuleReplace
             End With
             .ComboListReplace.Lines.Add()
             .ComboListReplace.Lines.Add()
-            .ComboListReplace.Lines(1).DefualtForbiddenString = ForbiddenString
-            .ComboListReplace.Lines(2).DefualtForbiddenString = ForbiddenString
+            .ComboListReplace.Lines(1).DefaultForbiddenString = ForbiddenString
+            .ComboListReplace.Lines(2).DefaultForbiddenString = ForbiddenString
         End With
     End Sub
     Friend Sub RefreshReplace(ByRef Owner As FormMain)

@@ -6,7 +6,7 @@ Public Class FormChooseDateFormat
         CallCom = CallCombo
     End Sub
 
-    Private Sub FormChooseDateType_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormChooseDateFormat_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If CallCom.Tag Is Nothing Then Exit Sub
         ' A saved format is restored only if the calling combo still has the option selected that
         ' it was saved for.
@@ -18,7 +18,7 @@ Public Class FormChooseDateFormat
     ''' <summary>
     ''' Every close, however it happens, overwrites the combo's Tag with the current format.
     ''' </summary>
-    Private Sub FormChooseDateType_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormChooseDateFormat_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         With CallCom
             .Tag = New Global.双龙文件批量改名.ModuleInitial.ChooseData With {
                 .Index = CallCom.SelectedIndex,

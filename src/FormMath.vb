@@ -58,7 +58,7 @@ Public Class FormMath
         End If
     End Sub
 
-    Private Sub FormRegex_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormMath_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If CallCom.Tag Is Nothing Then Return
         If CallCom.Tag.Index = CallCom.SelectedIndex Then Me.TextFormula.Text = CallCom.Tag.Data
     End Sub

@@ -29,7 +29,7 @@ Public Class FormScopeStrLength
     ''' <summary>
     ''' Every close saves the range, since there is no cancel path.
     ''' </summary>
-    Private Sub FormScopeLength_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormScopeStrLength_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Dim TempValue(1) As Decimal
         TempValue(0) = UpDownFrom.Value

@@ -33,7 +33,7 @@ Public Class FormStartIndex
         End If
     End Sub
 
-    Private Sub FormStartNum_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormStartIndex_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If CallCom.Tag Is Nothing Then Exit Sub
         If CallCom.Tag.Index = CallCom.SelectedIndex Then
             UpDownNum.Value = Decimal.Parse(CallCom.Tag.Data(0))

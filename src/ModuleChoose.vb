@@ -257,14 +257,14 @@ Module ModuleChoose
         Return True
     End Function
     Friend Function Choose7(ByRef FileName As String, ByRef Data() As ModuleInitial.ChooseData) As Boolean
-        ' Employee True means the previous piece was Index 6. The current piece is then searched
-        ' for forward from pos instead of being required exactly at pos.
-        Dim pos As Integer = 0, Employee As Boolean = False, Start As Integer
+        ' AfterAnyContent True means the previous piece was Index 6 (任意内容). The current piece is
+        ' then searched for forward from pos instead of being required exactly at pos.
+        Dim pos As Integer = 0, AfterAnyContent As Boolean = False, Start As Integer
         Do
             If pos = FileName.Count Then Return False
             Start = pos
             For i = 0 To Data.Count - 1
-                If Not Employee Then
+                If Not AfterAnyContent Then
                     Select Case Data(i).Index
                         Case -1
                             Dim s As String = DirectCast(Data(i).Data, String)
@@ -316,7 +316,7 @@ Module ModuleChoose
                             pos += DirectCast(Data(i).Data, Integer)
                         Case 6
                             pos += 1
-                            Employee = True
+                            AfterAnyContent = True
                     End Select
                 Else
                     ' Inside this inner Do, Continue Do targets this loop, not the outer one. So a
@@ -328,7 +328,7 @@ Module ModuleChoose
                         Select Case Data(i).Index
                             Case 5
                                 pos += DirectCast(Data(i).Data, Integer)
-                                Employee = False
+                                AfterAnyContent = False
                                 Exit Select
                             ' A second Index 6 consumes one more character and keeps searching
                             ' mode on for the next piece.
@@ -341,40 +341,40 @@ Module ModuleChoose
                                     Continue Do
                                 End If
                                 pos += s.Count
-                                Employee = False
+                                AfterAnyContent = False
                             Case 0
                                 If Not IsChinese(FileName(pos)) Then
                                     pos += 1
                                     Continue Do
                                 End If
                                 pos += 1
-                                Employee = False
+                                AfterAnyContent = False
                             Case 1
                                 If Not IsMatch(FileName(pos), "a"c, "z"c) AndAlso Not IsMatch(FileName(pos), "A"c, "Z"c) Then
                                     pos += 1
                                     Continue Do
                                 End If
                                 pos += 1
-                                Employee = False
+                                AfterAnyContent = False
                             Case 2
                                 If Not IsMatch(FileName(pos), "0"c, "9"c) Then
                                     pos += 1
                                     Continue Do
                                 End If
                                 pos += 1
-                                Employee = False
+                                AfterAnyContent = False
                             Case 3
                                 If Not IsMatch(FileName(pos), DirectCast(Data(i).Data(0), Char), DirectCast(Data(i).Data(1), Char)) Then
                                     pos += 1
                                     Continue Do
                                 End If
                                 pos += 1
-                                Employee = False
+                                AfterAnyContent = False
                             Case 4
                                 Dim Match As Function1.NumInf = GetNum(FileName, pos)
                                 If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                                     pos += Match.Length
-                                    Employee = False
+                                    AfterAnyContent = False
                                     Exit Select
                                 ElseIf Match.Num > -1 Then
                                     pos += Match.Length
@@ -384,7 +384,7 @@ Module ModuleChoose
                                     Continue Do
                                 End If
                             Case Else
-                                Employee = False
+                                AfterAnyContent = False
                         End Select
                         Exit Do
                     Loop
@@ -409,11 +409,11 @@ Module ModuleChoose
     '第8个
 
     Friend Function Choose8(ByRef FileName As String, ByRef Data() As ModuleInitial.ChooseData) As Boolean
-        Dim pos As Integer = 0, Employee As Boolean = False
+        Dim pos As Integer = 0, AfterAnyContent As Boolean = False
         ' The match is anchored at position 0 with no retry. Only a gap after Index 6 lets a piece
         ' be searched forward.
         For i = 0 To Data.Count - 1
-            If Not Employee Then
+            If Not AfterAnyContent Then
                 Select Case Data(i).Index
                     Case -1
                         Dim s As String = DirectCast(Data(i).Data, String)
@@ -454,7 +454,7 @@ Module ModuleChoose
                         pos += DirectCast(Data(i).Data, Integer)
                     Case 6
                         pos += 1
-                        Employee = True
+                        AfterAnyContent = True
                 End Select
             Else
                 Do
@@ -462,7 +462,7 @@ Module ModuleChoose
                     Select Case Data(i).Index
                         Case 5
                             pos += DirectCast(Data(i).Data, Integer)
-                            Employee = False
+                            AfterAnyContent = False
                             Exit Select
                         Case 6
                             pos += 1
@@ -473,40 +473,40 @@ Module ModuleChoose
                                 Continue Do
                             End If
                             pos += s.Count
-                            Employee = False
+                            AfterAnyContent = False
                         Case 0
                             If Not IsChinese(FileName(pos)) Then
                                 pos += 1
                                 Continue Do
                             End If
                             pos += 1
-                            Employee = False
+                            AfterAnyContent = False
                         Case 1
                             If Not IsMatch(FileName(pos), "a"c, "z"c) AndAlso Not IsMatch(FileName(pos), "A"c, "Z"c) Then
                                 pos += 1
                                 Continue Do
                             End If
                             pos += 1
-                            Employee = False
+                            AfterAnyContent = False
                         Case 2
                             If Not IsMatch(FileName(pos), "0"c, "9"c) Then
                                 pos += 1
                                 Continue Do
                             End If
                             pos += 1
-                            Employee = False
+                            AfterAnyContent = False
                         Case 3
                             If Not IsMatch(FileName(pos), DirectCast(Data(i).Data(0), Char), DirectCast(Data(i).Data(1), Char)) Then
                                 pos += 1
                                 Continue Do
                             End If
                             pos += 1
-                            Employee = False
+                            AfterAnyContent = False
                         Case 4
                             Dim Match As Function1.NumInf = GetNum(FileName, pos)
                             If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                                 pos += Match.Length
-                                Employee = False
+                                AfterAnyContent = False
                                 Exit Select
                             ElseIf Match.Num > -1 Then
                                 pos += Match.Length
@@ -516,7 +516,7 @@ Module ModuleChoose
                                 Continue Do
                             End If
                         Case Else
-                            Employee = False
+                            AfterAnyContent = False
                     End Select
                     Exit Do
                 Loop
@@ -525,7 +525,7 @@ Module ModuleChoose
             ' end.
             If pos >= FileName.Count AndAlso i <> Data.Count - 1 Then Return False
         Next
-        If Not Employee AndAlso pos <> FileName.Count Then Return False
+        If Not AfterAnyContent AndAlso pos <> FileName.Count Then Return False
         Return True
     End Function
     Friend Function Choose8(ByRef Owner As FormMain, ByRef FileNames() As String, ByVal Data() As ModuleInitial.ChooseData, ByVal CompleteCallBack As DoTickName) As Boolean()

@@ -300,7 +300,7 @@ Module ModuleChoose
                             End If
                             pos += 1
                         Case 4
-                            Dim Match As Function1.NumInf = GetNum(FileName, pos)
+                            Dim Match As ModuleFunction.NumInf = GetNum(FileName, pos)
                             If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                                 pos += Match.Length
                             ElseIf Match.Num > -1 Then
@@ -371,7 +371,7 @@ Module ModuleChoose
                                 pos += 1
                                 AfterAnyContent = False
                             Case 4
-                                Dim Match As Function1.NumInf = GetNum(FileName, pos)
+                                Dim Match As ModuleFunction.NumInf = GetNum(FileName, pos)
                                 If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                                     pos += Match.Length
                                     AfterAnyContent = False
@@ -442,7 +442,7 @@ Module ModuleChoose
                         End If
                         pos += 1
                     Case 4
-                        Dim Match As Function1.NumInf = GetNum(FileName, pos)
+                        Dim Match As ModuleFunction.NumInf = GetNum(FileName, pos)
                         If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                             pos += Match.Length
                         Else
@@ -503,7 +503,7 @@ Module ModuleChoose
                             pos += 1
                             AfterAnyContent = False
                         Case 4
-                            Dim Match As Function1.NumInf = GetNum(FileName, pos)
+                            Dim Match As ModuleFunction.NumInf = GetNum(FileName, pos)
                             If Match.Num >= DirectCast(Data(i).Data(0), Decimal) AndAlso Match.Num <= DirectCast(Data(i).Data(1), Decimal) Then
                                 pos += Match.Length
                                 AfterAnyContent = False

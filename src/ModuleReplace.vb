@@ -290,12 +290,12 @@ Module ModuleReplace
                             Next
                         Case 1
                             For Each itm As ListViewItem In Owner.ListFiles.CheckedItems
-                                FileNames(i) = Function1.GetP(itm.Text, ".")
+                                FileNames(i) = ModuleFunction.GetP(itm.Text, ".")
                                 i += 1
                             Next
                         Case 2
                             For Each itm As ListViewItem In Owner.ListFiles.CheckedItems
-                                FileNames(i) = Function1.GetM(itm.Text, ".")
+                                FileNames(i) = ModuleFunction.GetM(itm.Text, ".")
                                 i += 1
                             Next
                         Case 3
@@ -335,12 +335,12 @@ Module ModuleReplace
                             Next
                         Case 1
                             For Each itm As ListViewItem In Owner.ListFiles.SelectedItems
-                                FileNames(i) = Function1.GetP(itm.Text, ".")
+                                FileNames(i) = ModuleFunction.GetP(itm.Text, ".")
                                 i += 1
                             Next
                         Case 2
                             For Each itm As ListViewItem In Owner.ListFiles.SelectedItems
-                                FileNames(i) = Function1.GetM(itm.Text, ".")
+                                FileNames(i) = ModuleFunction.GetM(itm.Text, ".")
                                 i += 1
                             Next
                         Case 3

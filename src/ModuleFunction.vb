@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Windows.Forms
 
-Module Function1
+Module ModuleFunction
     Friend DateTypeStr() As String = New String() {"创建日期", "最后更改日期", "最后访问日期"}
     Friend RenameFileToolTip As String = "文件重命名数据，右键单击可添加、删除项"
     Friend RenameFoldToolTip As String = "目录命名数据，右键单击可添加、删除项"

@@ -45,7 +45,7 @@ Partial Class FormMain
         Me.LinkReplaceReplace = New System.Windows.Forms.LinkLabel()
         Me.LabelRangeReplace = New System.Windows.Forms.Label()
         Me.ComboListReplace = New 双龙文件批量改名.ComboList()
-        Me.TabUsalExtract = New System.Windows.Forms.TabPage()
+        Me.TabExtract = New System.Windows.Forms.TabPage()
         Me.ComboExtractAction = New System.Windows.Forms.ComboBox()
         Me.LabelExtractAction = New System.Windows.Forms.Label()
         Me.LabelExtractRename = New System.Windows.Forms.Label()
@@ -84,7 +84,7 @@ Partial Class FormMain
         Me.TabFunction.SuspendLayout()
         Me.TabCommon.SuspendLayout()
         Me.TabReplace.SuspendLayout()
-        Me.TabUsalExtract.SuspendLayout()
+        Me.TabExtract.SuspendLayout()
         Me.TabClassify.SuspendLayout()
         CType(Me.PictureWait, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.MenuFilesC.SuspendLayout()
@@ -207,7 +207,7 @@ Partial Class FormMain
         '
         Me.TabFunction.Controls.Add(Me.TabCommon)
         Me.TabFunction.Controls.Add(Me.TabReplace)
-        Me.TabFunction.Controls.Add(Me.TabUsalExtract)
+        Me.TabFunction.Controls.Add(Me.TabExtract)
         Me.TabFunction.Controls.Add(Me.TabClassify)
         Me.TabFunction.Location = New System.Drawing.Point(23, 273)
         Me.TabFunction.Name = "TabFunction"
@@ -300,25 +300,25 @@ Partial Class FormMain
         Me.ComboListReplace.Size = New System.Drawing.Size(561, 115)
         Me.ComboListReplace.TabIndex = 0
         '
-        'TabUsalExtract
+        'TabExtract
         '
-        Me.TabUsalExtract.Controls.Add(Me.ComboExtractAction)
-        Me.TabUsalExtract.Controls.Add(Me.LabelExtractAction)
-        Me.TabUsalExtract.Controls.Add(Me.LabelExtractRename)
-        Me.TabUsalExtract.Controls.Add(Me.LinkExtractTo)
-        Me.TabUsalExtract.Controls.Add(Me.ComboExtractChoose2)
-        Me.TabUsalExtract.Controls.Add(Me.ComboExtractChoose1)
-        Me.TabUsalExtract.Controls.Add(Me.LabelExtractChoose)
-        Me.TabUsalExtract.Controls.Add(Me.ComboExtractRange)
-        Me.TabUsalExtract.Controls.Add(Me.LabelExtractRange)
-        Me.TabUsalExtract.Controls.Add(Me.ComboListExtract)
-        Me.TabUsalExtract.Controls.Add(Me.LimitComboExtractTo)
-        Me.TabUsalExtract.Location = New System.Drawing.Point(4, 22)
-        Me.TabUsalExtract.Name = "TabUsalExtract"
-        Me.TabUsalExtract.Size = New System.Drawing.Size(644, 147)
-        Me.TabUsalExtract.TabIndex = 2
-        Me.TabUsalExtract.Text = "逻辑提取"
-        Me.TabUsalExtract.UseVisualStyleBackColor = True
+        Me.TabExtract.Controls.Add(Me.ComboExtractAction)
+        Me.TabExtract.Controls.Add(Me.LabelExtractAction)
+        Me.TabExtract.Controls.Add(Me.LabelExtractRename)
+        Me.TabExtract.Controls.Add(Me.LinkExtractTo)
+        Me.TabExtract.Controls.Add(Me.ComboExtractChoose2)
+        Me.TabExtract.Controls.Add(Me.ComboExtractChoose1)
+        Me.TabExtract.Controls.Add(Me.LabelExtractChoose)
+        Me.TabExtract.Controls.Add(Me.ComboExtractRange)
+        Me.TabExtract.Controls.Add(Me.LabelExtractRange)
+        Me.TabExtract.Controls.Add(Me.ComboListExtract)
+        Me.TabExtract.Controls.Add(Me.LimitComboExtractTo)
+        Me.TabExtract.Location = New System.Drawing.Point(4, 22)
+        Me.TabExtract.Name = "TabExtract"
+        Me.TabExtract.Size = New System.Drawing.Size(644, 147)
+        Me.TabExtract.TabIndex = 2
+        Me.TabExtract.Text = "逻辑提取"
+        Me.TabExtract.UseVisualStyleBackColor = True
         '
         'ComboExtractAction
         '
@@ -693,8 +693,8 @@ Partial Class FormMain
         Me.TabCommon.PerformLayout()
         Me.TabReplace.ResumeLayout(False)
         Me.TabReplace.PerformLayout()
-        Me.TabUsalExtract.ResumeLayout(False)
-        Me.TabUsalExtract.PerformLayout()
+        Me.TabExtract.ResumeLayout(False)
+        Me.TabExtract.PerformLayout()
         Me.TabClassify.ResumeLayout(False)
         Me.TabClassify.PerformLayout()
         CType(Me.PictureWait, System.ComponentModel.ISupportInitialize).EndInit()
@@ -735,7 +735,7 @@ Partial Class FormMain
     Friend WithEvents LinkReplaceReplace As System.Windows.Forms.LinkLabel
     Friend WithEvents BackFolder As System.ComponentModel.BackgroundWorker
     Friend WithEvents BackFile As System.ComponentModel.BackgroundWorker
-    Friend WithEvents TabUsalExtract As System.Windows.Forms.TabPage
+    Friend WithEvents TabExtract As System.Windows.Forms.TabPage
     Friend WithEvents LimitComboExtractTo As 双龙文件批量改名.LimitCombo
     Friend WithEvents ComboExtractChoose2 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboExtractChoose1 As System.Windows.Forms.ComboBox

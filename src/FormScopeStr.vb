@@ -124,21 +124,21 @@ Public Class FormScopeStr
                 ' the time the dialog closes.
                 ScopeData(0).Data = ComboFrom.Tag.Data
             Case 3, 5
-                Dim Chinese As New ChooseData
-                Chinese.Index = TextFrom.SelectedIndex
-                Select Case Chinese.Index
+                Dim CharClass As New ChooseData
+                CharClass.Index = TextFrom.SelectedIndex
+                Select Case CharClass.Index
                     Case -1
-                        Chinese.Data = TextFrom.Text
+                        CharClass.Data = TextFrom.Text
                 End Select
-                ScopeData(0).Data = Chinese
+                ScopeData(0).Data = CharClass
             Case 4, 6
-                Dim Chinese As New ChooseData
-                Chinese.Index = TextFrom.SelectedIndex
-                Select Case Chinese.Index
+                Dim CharClass As New ChooseData
+                CharClass.Index = TextFrom.SelectedIndex
+                Select Case CharClass.Index
                     Case -1
-                        Chinese.Data = TextFrom.Text
+                        CharClass.Data = TextFrom.Text
                 End Select
-                ScopeData(0).Data = New Object() {Chinese, ComboFrom.Tag.Data}
+                ScopeData(0).Data = New Object() {CharClass, ComboFrom.Tag.Data}
         End Select
         '设置到的数据
         ScopeData(1).Index = ComboTo.SelectedIndex
@@ -149,21 +149,21 @@ Public Class FormScopeStr
             Case 2
                 ScopeData(1).Data = ComboTo.Tag.Data
             Case 3, 5
-                Dim Chinese As New ChooseData
-                Chinese.Index = TextTo.SelectedIndex
-                Select Case Chinese.Index
+                Dim CharClass As New ChooseData
+                CharClass.Index = TextTo.SelectedIndex
+                Select Case CharClass.Index
                     Case -1
-                        Chinese.Data = TextTo.Text
+                        CharClass.Data = TextTo.Text
                 End Select
-                ScopeData(1).Data = Chinese
+                ScopeData(1).Data = CharClass
             Case 4, 6
-                Dim Chinese As New ChooseData
-                Chinese.Index = TextTo.SelectedIndex
-                Select Case Chinese.Index
+                Dim CharClass As New ChooseData
+                CharClass.Index = TextTo.SelectedIndex
+                Select Case CharClass.Index
                     Case -1
-                        Chinese.Data = TextTo.Text
+                        CharClass.Data = TextTo.Text
                 End Select
-                ScopeData(1).Data = New Object() {Chinese, ComboTo.Tag.Data}
+                ScopeData(1).Data = New Object() {CharClass, ComboTo.Tag.Data}
         End Select
 
         ' Tagged with the caller's current index, which Load compares before restoring.

@@ -63,8 +63,8 @@ Public Class LimitCombo
     ''' edit box never insert it.
     ''' </summary>
     Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        For Each again As Char In ForbidStr
-            If e.KeyChar = again Then
+        For Each Forbidden As Char In ForbidStr
+            If e.KeyChar = Forbidden Then
                 e.KeyChar = ChrW(0)
                 e.Handled = True
                 Exit For

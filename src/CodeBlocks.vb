@@ -57,7 +57,7 @@ Public Class CodeBlocks
 
     Private Shared Function CreateErrorDescription(ByRef Errors As CompilerErrorCollection) As String
         Dim rtnStr As String = ""
-        For i As Integer = 0 To Errors.Count - 1 Step 1
+        For i As Integer = 0 To Errors.Count - 1
             rtnStr &= Errors(i).ErrorText & vbCrLf
         Next
         Return rtnStr

@@ -45,7 +45,6 @@ Public Class FormFormat
         TmpCombo.Index = CallCom.SelectedIndex
         TmpCombo.Data = GetState
         CallCom.Tag = TmpCombo
-        DealLine = Nothing
 
     End Sub
 
@@ -76,7 +75,6 @@ Public Class FormFormat
                 End Select
             Next
         End If
-        DealLine = Nothing
     End Sub
 
     Private Sub ComboListFormat_Combo_DropDownClosed(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListFormat.Combo_DropDownClosed

@@ -139,7 +139,6 @@ Public Class FormIncludeChoose
             Next
             GetWantedContent.Add(TmpData)
         Next
-        TmpData = Nothing
         Dim TmpTag As New ChooseData With {.Index = CallCom.SelectedIndex, .Data = GetWantedContent}
         CallCom.Tag = TmpTag
 

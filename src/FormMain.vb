@@ -97,7 +97,6 @@ Public Class FormMain
     Private Sub BackFolder_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles BackFolder.DoWork
         ' The map is replaced at the start of each load, so watcher events for paths from the
         ' previous folder no longer find their keys.
-        FoldList = Nothing
         FoldList = New Dictionary(Of String, ListViewItem)
 
         Dim Root As String = e.Argument
@@ -165,7 +164,6 @@ Public Class FormMain
     End Sub
 
     Private Sub BackFile_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles BackFile.DoWork
-        FileList = Nothing
         FileList = New Dictionary(Of String, ListViewItem)
 
         Dim Root As String = DirectCast(e.Argument, GetFileData).Root
@@ -206,10 +204,6 @@ Public Class FormMain
         If Count > 0 Then
             BackFile.ReportProgress(0, Files)
         End If
-
-        ' Only the local reference is dropped. The UI has already been given the list through the
-        ' reports.
-        Files = Nothing
     End Sub
 
     Private Sub BackFile_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackFile.ProgressChanged
@@ -236,8 +230,6 @@ Public Class FormMain
             Item.Selected = True
             FileList.Add(ArrData(i).Name, Item)
         Next
-
-        Item = Nothing
     End Sub
 
     Private Sub BackFile_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackFile.RunWorkerCompleted

@@ -16,7 +16,7 @@ Public Class FormStrLength
     Private Sub FormStrLength_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If CallCom.Tag Is Nothing Then Exit Sub
         If CallCom.Tag.Index = CallCom.SelectedIndex Then
-            UpDownNum.Value = Decimal.Parse(CStr(CInt(CallCom.Tag.Data)))
+            UpDownNum.Value = CDec(CallCom.Tag.Data)
         End If
     End Sub
 

@@ -38,7 +38,6 @@ Friend Class ListViewSubItemComparerText
             GoTo there
         End If
         rtnint = String.Compare(xText, yText)
-        GoTo there
 there:
         ' Descending order flips the sign of the ascending result.
         If _Order = SortOrder.Descending Then rtnint *= -1

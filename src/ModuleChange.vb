@@ -11,7 +11,6 @@ Module ModuleChange
         ByRef NewNames() As String, ByVal IsFile As Boolean, ByVal CompleteCallBack As NameChanged)
 
     Private Function GetOldNames(ByRef Owner As FormMain) As String()
-        Dim TempCombo As ComboLine = Owner.ComboListCommon.Lines(0)
         Dim I As Integer = 0
         If Owner.Check.Checked Then
             Dim TempArray(Owner.ListFiles.CheckedItems.Count - 1) As String
@@ -31,7 +30,6 @@ Module ModuleChange
     End Function
 
     Private Function GetNewNames(ByRef Owner As FormMain) As String()
-        Dim TempCombo As ComboLine = Owner.ComboListCommon.Lines(0)
         Dim I As Integer = 0
         If Owner.Check.Checked Then
             Dim TempArray(Owner.ListFiles.CheckedItems.Count - 1) As String

@@ -135,7 +135,6 @@ Module ModuleChoose
     End Function
     Friend Function Choose3(ByRef Owner As FormMain, ByRef FileNames() As String, ByVal Data As List(Of ModuleInitial.ChooseData()), ByVal CompleteCallBack As DoTickName) As Boolean()
         Dim bln(FileNames.Count - 1) As Boolean
-        Dim pos As Integer = 0
         AllTick(bln)
         For i = 0 To FileNames.Count - 1
             bln(i) = Choose3(FileNames(i), Data)

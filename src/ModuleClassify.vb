@@ -429,7 +429,6 @@ Module ModuleClassify
         Dim PreTime As Date
         Dim dTime As Date
         Dim dTimeSum As Date
-        Dim Ex As Exception
         Try
             If IsFile Then
                 Select Case DateType
@@ -504,8 +503,7 @@ Module ModuleClassify
                         Next
                 End Select
             End If
-        Catch ex0 As Exception
-            Ex = ex0
+        Catch Ex As Exception
             MsgBox("在获取时间信息时遇到错误：" & vbCrLf & Ex.Message & vbCrLf & "操作即将终止！", , "错误")
             ' Skips grouping and the dialog but still posts the completion callback, so the form
             ' is re-enabled.
@@ -521,7 +519,7 @@ Module ModuleClassify
             ' The first key only sets PreTime, because m is -1 there. With values 10, 20, 100 and
             ' 110, slots 0 to 2 receive 10, 80 and 10; items sharing a key add no gap.
             If m > -1 Then
-                TimeDif(m) = DateToSec((de.Key - PreTime))
+                TimeDif(m) = DateToSec(de.Key - PreTime)
             End If
             m += 1
             PreTime = de.Key
@@ -579,7 +577,7 @@ Module ModuleClassify
             For Each o2 As ChooseData In ReNameData1
                 Select Case o2.Index
                     Case ReNameType.Intact_Str
-                        Node.Text &= CStr((o2.Data))
+                        Node.Text &= CStr(o2.Data)
                     Case ReNameType.FileDate
                         ' The start label is the group's first key, formatted with o2.Data as a
                         ' date format string.
@@ -621,7 +619,6 @@ Module ModuleClassify
         Dim m, n As Integer
         Dim PreTime As Decimal
         Dim dTime As Decimal
-        Dim Ex As Exception
         Try
             If IsFile Then
                 For Each h As String In FileNames
@@ -645,8 +642,7 @@ Module ModuleClassify
                     End If
                 Next
             End If
-        Catch ex0 As Exception
-            Ex = ex0
+        Catch Ex As Exception
             MsgBox("在获取大小信息时遇到错误：" & vbCrLf & Ex.Message & vbCrLf & "操作即将终止！", , "错误")
             GoTo 100
 
@@ -943,11 +939,11 @@ Module ModuleClassify
         For m = 0 To ReNameData.Count - 1
             Select Case ReNameData(m).Index
                 Case ReNameType.Intact_Str
-                    ReNameString &= CStr((ReNameData(m).Data))
+                    ReNameString &= CStr(ReNameData(m).Data)
                 Case ReNameType.FileName
                     ReNameString &= MName
                 Case ReNameType.Extract_Str
-                    ReNameString &= CType((ReNameData(m).Data), StrExtract).DoExtractStr(MName)
+                    ReNameString &= CType(ReNameData(m).Data, StrExtract).DoExtractStr(MName)
             End Select
         Next m
         Return ReNameString

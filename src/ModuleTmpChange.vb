@@ -38,7 +38,6 @@ Module ModuleTmpChange
                             Dim tmpiBit As Integer = Integer.Parse(Data(I2).Data(1))
                             Dim tmpcha As String = Data(I2).Data(2)
                             Rtn(I1) += CompleteString(tmpstr, tmpiBit, tmpcha)
-                            Data(I2).Data(2) = tmpcha
                         Case 3 '时间
                             ' Data(0) picks the timestamp: "0" creation, "1" last write, "2" last
                             ' access. Any other value adds nothing. Data(1) is a .NET date format
@@ -71,7 +70,6 @@ Module ModuleTmpChange
                             Dim tmpiBit As Integer = Integer.Parse(Data(I2).Data(1))
                             Dim tmpcha As String = Data(I2).Data(2)
                             Rtn(I1) += CompleteString(tmpstr, tmpiBit, tmpcha)
-                            Data(I2).Data(2) = tmpcha
                         Case 2 '时间
                             Select Case Data(I2).Data(0)
                                 Case "0"

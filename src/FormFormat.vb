@@ -29,12 +29,12 @@ Public Class FormFormat
         Dim GetState(DealLine.ComboCount - 1) As ChooseData
         For i As Integer = 0 To GetState.Count - 1
             GetState(i) = New ChooseData
-            GetState(i).Index = CType(Me.ComboListFormat.Lines(0).Combos(i), ComboBox).SelectedIndex
+            GetState(i).Index = Me.ComboListFormat.Lines(0).Combos(i).SelectedIndex
             ' Only free text (-1) and the range items 3, 4 and 5 carry data. For the range items
             ' the whole saved entry is taken from the combo's Tag.
             Select Case GetState(i).Index
                 Case -1
-                    GetState(i).Data = CType(DealLine.Combos(i), ComboBox).Text
+                    GetState(i).Data = DealLine.Combos(i).Text
                 Case 3, 4, 5
                     GetState(i) = DealLine.Combos(i).Tag
             End Select
@@ -66,10 +66,10 @@ Public Class FormFormat
             For i As Integer = 0 To GetChoose.Count - 1
                 ' The index is set before the text or Tag, so free text typed earlier is not
                 ' overwritten by the item text.
-                CType(DealLine.AddCombo(-1), ComboBox).SelectedIndex = GetChoose(i).Index
+                DealLine.AddCombo(-1).SelectedIndex = GetChoose(i).Index
                 Select Case GetChoose(i).Index
                     Case -1
-                        CType(DealLine.Combos(i), ComboBox).Text = GetChoose(i).Data
+                        DealLine.Combos(i).Text = GetChoose(i).Data
                     Case 3, 4, 5
                         DealLine.Combos(i).Tag = GetChoose(i)
                 End Select
@@ -84,21 +84,21 @@ Public Class FormFormat
         End If
         IsGettingInformation = True
         ' When an item is selected, the shown text is reset to that item's text.
-        If CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex > -1 AndAlso sender.Lin.Combos(sender.Ind).SelectedItem <> (CType(sender.Lin.Combos(sender.Ind), ComboBox).Text) Then
-            CType(sender.Lin.Combos(sender.Ind), ComboBox).Text = CType(sender.Lin.Combos(sender.Ind).SelectedItem, String)
+        If sender.Lin.Combos(sender.Ind).SelectedIndex > -1 AndAlso sender.Lin.Combos(sender.Ind).SelectedItem <> sender.Lin.Combos(sender.Ind).Text Then
+            sender.Lin.Combos(sender.Ind).Text = CType(sender.Lin.Combos(sender.Ind).SelectedItem, String)
         End If
 
 
-        Select Case CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex
+        Select Case sender.Lin.Combos(sender.Ind).SelectedIndex
 
             Case 3
-                Dim tmpfrm As New FormScopeLetter(CType(sender.Lin.Combos(sender.Ind), ComboBox))
+                Dim tmpfrm As New FormScopeLetter(sender.Lin.Combos(sender.Ind))
                 tmpfrm.ShowDialog(Me)
             Case 4
-                Dim tmpfrm As New FormScopeNum(CType(sender.Lin.Combos(sender.Ind), ComboBox))
+                Dim tmpfrm As New FormScopeNum(sender.Lin.Combos(sender.Ind))
                 tmpfrm.ShowDialog(Me)
             Case 5
-                Dim tmpfrm As New FormStrLength(CType(sender.Lin.Combos(sender.Ind), ComboBox))
+                Dim tmpfrm As New FormStrLength(sender.Lin.Combos(sender.Ind))
                 tmpfrm.ShowDialog(Me)
         End Select
         Me.ComboListFormat.Refresh()
@@ -107,7 +107,7 @@ Public Class FormFormat
 
     Private Sub ComboListFormat_Combo_TextChanged(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListFormat.Combo_TextChanged
         ' Only typed text (no item selected) goes through the same handler and its re-entry guard.
-        If CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex = -1 Then
+        If sender.Lin.Combos(sender.Ind).SelectedIndex = -1 Then
             Me.ComboListFormat_Combo_DropDownClosed(sender, e)
         End If
     End Sub

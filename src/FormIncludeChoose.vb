@@ -55,12 +55,12 @@ Public Class FormIncludeChoose
     Private Sub ComboListChoose_Combo_IndexChanged(ByRef sender As ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListChoose.Combo_IndexChanged
         If Not Me.IsOnShown Then
             Me.IsOnShown = True
-            Select Case CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex
+            Select Case sender.Lin.Combos(sender.Ind).SelectedIndex
                 Case 3
-                    Dim tmpfrm As New FormScopeLetter(CType(sender.Lin.Combos(sender.Ind), ComboBox))
+                    Dim tmpfrm As New FormScopeLetter(sender.Lin.Combos(sender.Ind))
                     tmpfrm.ShowDialog(Me)
                 Case 4
-                    Dim tmpfrm As New FormScopeNum(CType(sender.Lin.Combos(sender.Ind), ComboBox))
+                    Dim tmpfrm As New FormScopeNum(sender.Lin.Combos(sender.Ind))
                     tmpfrm.ShowDialog(Me)
             End Select
             Me.IsOnShown = False
@@ -112,7 +112,7 @@ Public Class FormIncludeChoose
 
                 ' Both answers leave without saving. Yes resets the caller to item 0, and No keeps
                 ' the form open.
-                If CType(Me.ComboListChoose.Lines(i).Combos(j), ComboBox).Text = "" Then
+                If Me.ComboListChoose.Lines(i).Combos(j).Text = "" Then
                     If MsgBox("列表中含有空白数据，立即退出吗？", MsgBoxStyle.YesNo, "空白数据") = MsgBoxResult.Yes Then
                         CallCom.SelectedIndex = 0
                     Else
@@ -121,9 +121,9 @@ Public Class FormIncludeChoose
                     Exit Sub
                 End If
 
-                Select Case CType(Me.ComboListChoose.Lines(i).Combos(j), ComboBox).SelectedIndex
+                Select Case Me.ComboListChoose.Lines(i).Combos(j).SelectedIndex
                     Case -1
-                        TmpData(j) = New ChooseData With {.Index = -1, .Data = CType(Me.ComboListChoose.Lines(i).Combos(j), ComboBox).Text}
+                        TmpData(j) = New ChooseData With {.Index = -1, .Data = Me.ComboListChoose.Lines(i).Combos(j).Text}
                     ' Items 0 to 2 need no data; range items keep the Tag set by their dialog.
                     Case 0
                         TmpData(j) = New ChooseData With {.Index = 0, .Data = Nothing}

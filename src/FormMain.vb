@@ -461,7 +461,7 @@ Public Class FormMain
                 If sender.Ind = 1 Then
                     ' In the condition combo, odd choices open the "contains" picker and even
                     ' choices the "does not contain" one, both using the same dialog.
-                    Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                    Select Case sender.Lin(sender.Ind).SelectedIndex
                         Case 1
                             Dim ItFix As New FormIncludeChoose(sender.Lin(sender.Ind))
                             ItFix.Text = "选择含有的项目"
@@ -510,13 +510,13 @@ Public Class FormMain
                     ' File mode and folder mode fill this combo with different item lists, so the
                     ' same option sits at index 3 for files and index 1 for folders.
                     If RadioFile.Checked Then
-                        Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                        Select Case sender.Lin(sender.Ind).SelectedIndex
                             Case 3
                                 Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                 ItFix.ShowDialog(Me)
                         End Select
                     Else
-                        Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                        Select Case sender.Lin(sender.Ind).SelectedIndex
                             Case 1
                                 Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                 ItFix.ShowDialog(Me)
@@ -525,7 +525,7 @@ Public Class FormMain
                 End If
             Case 1
                 If RadioFile.Checked Then
-                    Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                    Select Case sender.Lin(sender.Ind).SelectedIndex
                         Case 2
                             Dim ItFix As New FormStartIndex(sender.Lin(sender.Ind))
                             ItFix.ShowDialog(Me)
@@ -534,7 +534,7 @@ Public Class FormMain
                             ItFix.ShowDialog(Me)
                     End Select
                 Else
-                    Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                    Select Case sender.Lin(sender.Ind).SelectedIndex
                         Case 1
                             Dim ItFix As New FormStartIndex(sender.Lin(sender.Ind))
                             ItFix.ShowDialog(Me)
@@ -573,9 +573,9 @@ Public Class FormMain
 
         ' When a listed item is chosen, Text is forced to match it, because an editable combo can
         ' still show typed text. Checks that read Text, such as HaveNullCombo, depend on this.
-        If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex > -1 Then
-            If sender.Lin(sender.Ind).SelectedItem <> DirectCast(sender.Lin(sender.Ind), ComboBox).Text Then
-                DirectCast(sender.Lin(sender.Ind), ComboBox).Text = sender.Lin(sender.Ind).SelectedItem
+        If sender.Lin(sender.Ind).SelectedIndex > -1 Then
+            If sender.Lin(sender.Ind).SelectedItem <> sender.Lin(sender.Ind).Text Then
+                sender.Lin(sender.Ind).Text = sender.Lin(sender.Ind).SelectedItem
             End If
         End If
 
@@ -586,13 +586,13 @@ Public Class FormMain
                         Select Case sender.Ind
                             Case 0
                                 If RadioFile.Checked Then
-                                    Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                                    Select Case sender.Lin(sender.Ind).SelectedIndex
                                         Case 3
                                             Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                             ItFix.ShowDialog(Me)
                                     End Select
                                 Else
-                                    Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                                    Select Case sender.Lin(sender.Ind).SelectedIndex
                                         Case 1
                                             Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                             ItFix.ShowDialog(Me)
@@ -600,7 +600,7 @@ Public Class FormMain
                                 End If
                         End Select
                     Case 1
-                        Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                        Select Case sender.Lin(sender.Ind).SelectedIndex
                             ' Index -1 means free text typed by the user, not a listed choice.
                             Case -1
                                 SetComboLine1StrReplace(Me)
@@ -629,15 +629,15 @@ Public Class FormMain
                         End Select
                 End Select
             Case 1
-                Select Case DirectCast(ComboListReplace.Lines(0)(1), ComboBox).SelectedIndex
+                Select Case ComboListReplace.Lines(0)(1).SelectedIndex
                     Case -1
-                        If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                        If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                             Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
                             ItFix.ShowDialog(Me)
                         End If
                     Case 0, 1, 3
                     Case 2, 4
-                        Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                        Select Case sender.Lin(sender.Ind).SelectedIndex
                             Case 1
                                 Dim ItFix As New FormMath(sender.Lin(sender.Ind))
                                 ItFix.ShowDialog(Me)
@@ -647,7 +647,7 @@ Public Class FormMain
                             Case 3
                         End Select
                     Case 5, 6
-                        Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                        Select Case sender.Lin(sender.Ind).SelectedIndex
                             Case 3
                                 Dim ItFix As New FormScopeLetter(sender.Lin(sender.Ind))
                                 ItFix.ShowDialog(Me)
@@ -660,18 +660,18 @@ Public Class FormMain
                         End Select
                         SetComboLine2FormatReplace(Me)
                     Case 7
-                        If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                        If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                             Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
                             ItFix.ShowDialog(Me)
                         End If
                 End Select
             Case 2
-                Select Case DirectCast(ComboListReplace.Lines(0)(1), ComboBox).SelectedIndex
+                Select Case ComboListReplace.Lines(0)(1).SelectedIndex
                     Case 5, 6
                         Dim T As ReplaceL3Format = GetFormatTypeReplace(Me, sender.Ind)
 
                         If T.ComboIndex >= 0 Then
-                            Select Case DirectCast(ComboListReplace.Lines(1)(T.ComboIndex), ComboBox).SelectedIndex
+                            Select Case ComboListReplace.Lines(1)(T.ComboIndex).SelectedIndex
                                 Case -1, 5, 6
                                     If T.SelectIndex = 1 Then
                                         Dim ItFix As New FormComplement(sender.Lin(sender.Ind))
@@ -700,7 +700,7 @@ Public Class FormMain
         ' Only typed text (no listed item selected) is routed through the drop-down handler, so
         ' typed and picked entries get the same handling. The shared flag stops this from running
         ' again while that handler is working.
-        If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = -1 Then
+        If sender.Lin(sender.Ind).SelectedIndex = -1 Then
             ComboListReplace_Combo_DropDownClosed(sender, e)
         End If
     End Sub
@@ -711,7 +711,7 @@ Public Class FormMain
         If ComboListReplace.Lines(0).ComboCount < 2 Then Exit Sub
 
         With ComboListReplace.Lines(2)
-            Select Case DirectCast(ComboListReplace.Lines(0)(1), ComboBox).SelectedIndex
+            Select Case ComboListReplace.Lines(0)(1).SelectedIndex
                 Case 5, 6
                     Select Case sender.Lin.Index
                         Case 1
@@ -887,12 +887,12 @@ Public Class FormMain
                                 .Lines(0).DefaultComboItems.Add(Str)
                             Next
                             .Lines(1).DefaultToolTipText = RenameFoldToolTip
-                            DirectCast(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(0).AddCombo(-1).SelectedIndex = 0
                             For Each Str As String In Classify_ReName_Str
                                 .Lines(2).DefaultComboItems.Add(Str)
                             Next
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
-                            DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case 1
                             .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = True
@@ -901,7 +901,7 @@ Public Class FormMain
                                 .Lines(0).DefaultComboItems.Add(Str)
                             Next
                             .Lines(0).DefaultToolTipText = RenameFileToolTip
-                            DirectCast(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(0).AddCombo(-1).SelectedIndex = 0
 
                             Dim ItFix As New FormScopeStr(ComboClassifyType2)
                             ' The owner passed here is the combo that raised the event, not the
@@ -917,17 +917,17 @@ Public Class FormMain
 
                             .Lines(0).AddCombo(-1)
                             For Each Str As String In DateTypeStr
-                                DirectCast(.Lines(0)(0), ComboBox).Items.Add(Str)
+                                .Lines(0)(0).Items.Add(Str)
                             Next
-                            DirectCast(.Lines(0)(0), ComboBox).SelectedIndex = 0
+                            .Lines(0)(0).SelectedIndex = 0
 
                             .Lines(0).AddCombo(-1)
                             ' Sensitivity choices run from 0 to 10. Index 8 preselects the value
                             ' 8.
                             For DInf As Integer = 0 To 10
-                                DirectCast(.Lines(0)(1), ComboBox).Items.Add(DInf)
+                                .Lines(0)(1).Items.Add(DInf)
                             Next
-                            DirectCast(.Lines(0)(1), ComboBox).SelectedIndex = 8
+                            .Lines(0)(1).SelectedIndex = 8
                             .Lines(0)(1).ToolTipText = SensiToolTip
 
                             For Each Str As String In Classify_ReNameDate_Str
@@ -940,7 +940,7 @@ Public Class FormMain
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
 
                             .Lines(1).AddCombo(-1)
-                            DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case 3
                             .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
                             .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
@@ -951,9 +951,9 @@ Public Class FormMain
 
                             .Lines(0).AddCombo(-1)
                             For DInf As Integer = 0 To 10
-                                DirectCast(.Lines(0)(0), ComboBox).Items.Add(DInf)
+                                .Lines(0)(0).Items.Add(DInf)
                             Next
-                            DirectCast(.Lines(0)(0), ComboBox).SelectedIndex = 8
+                            .Lines(0)(0).SelectedIndex = 8
                             .Lines(0)(0).ToolTipText = SensiToolTip
 
                             For Each Str As String In Classify_ReNameFileLength_Str
@@ -966,7 +966,7 @@ Public Class FormMain
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
 
                             .Lines(1).AddCombo(-1)
-                            DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case 4
                             .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
                             .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
@@ -977,9 +977,9 @@ Public Class FormMain
 
                             .Lines(0).AddCombo(-1)
                             For DInf As Integer = 0 To 10
-                                DirectCast(.Lines(0)(0), ComboBox).Items.Add(DInf)
+                                .Lines(0)(0).Items.Add(DInf)
                             Next
-                            DirectCast(.Lines(0)(0), ComboBox).SelectedIndex = 8
+                            .Lines(0)(0).SelectedIndex = 8
                             .Lines(0)(0).ToolTipText = SensiToolTip
 
                             For Each Str As String In Classify_ReNameNameLength_Str
@@ -992,7 +992,7 @@ Public Class FormMain
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
 
                             .Lines(1).AddCombo(-1)
-                            DirectCast(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                     End Select
             End Select
         End With
@@ -1009,7 +1009,7 @@ Public Class FormMain
                     Case 0
                         If sender.Lin.Index = 0 Then
                             ComboListClassify.Lines(1).InsertCombo(sender.Ind, -1)
-                            DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 0
+                            sender.Lin(sender.Ind).SelectedIndex = 0
                         End If
                 End Select
         End Select
@@ -1046,7 +1046,7 @@ Public Class FormMain
                     Case 0
                         Select Case sender.Lin.Index
                             Case 0
-                                Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                                Select Case sender.Lin(sender.Ind).SelectedIndex
                                     Case 1
                                         Dim ItFix As New FormIncludeChoose(sender.Lin(sender.Ind))
                                         ItFix.Text = "选择含有的项目"
@@ -1088,7 +1088,7 @@ Public Class FormMain
                                         ItFix.ShowDialog(Me)
                                 End Select
                             Case 2
-                                If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                                If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                                     Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                     ItFix.ShowDialog(Me)
                                 End If
@@ -1097,7 +1097,7 @@ Public Class FormMain
                         End Select
                     Case 1
                         If sender.Lin.Index = 0 Then
-                            If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                            If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                                 Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                 ItFix.ShowDialog(Me)
                             End If
@@ -1105,13 +1105,13 @@ Public Class FormMain
                     Case 2
                         Select Case sender.Lin.Index
                             Case 1
-                                Select Case DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex
+                                Select Case sender.Lin(sender.Ind).SelectedIndex
                                     Case 0, 1
                                         Dim ItFix As New FormChooseDateFormat(sender.Lin(sender.Ind))
                                         ItFix.ShowDialog(Me)
                                 End Select
                             Case 2
-                                If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                                If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                                     Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                     ItFix.ShowDialog(Me)
                                 End If
@@ -1119,7 +1119,7 @@ Public Class FormMain
                     Case 3
                         Select Case sender.Lin.Index
                             Case 2
-                                If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                                If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                                     Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                     ItFix.ShowDialog(Me)
                                 End If
@@ -1127,7 +1127,7 @@ Public Class FormMain
                     Case 4
                         Select Case sender.Lin.Index
                             Case 2
-                                If DirectCast(sender.Lin(sender.Ind), ComboBox).SelectedIndex = 1 Then
+                                If sender.Lin(sender.Ind).SelectedIndex = 1 Then
                                     Dim ItFix As New FormScopeStr(sender.Lin(sender.Ind))
                                     ItFix.ShowDialog(Me)
                                 End If
@@ -1245,7 +1245,7 @@ Public Class FormMain
             For ComboInd As Integer = 0 To CheckComboList.Lines(ComboLineInd).ComboCount - 1
                 ' An empty combo anywhere blocks the action. A line with no combos passes this
                 ' check.
-                If DirectCast(CheckComboList.Lines(ComboLineInd)(ComboInd), ComboBox).Text = "" Then
+                If CheckComboList.Lines(ComboLineInd)(ComboInd).Text = "" Then
                     Return True
                 End If
             Next

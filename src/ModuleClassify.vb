@@ -141,18 +141,18 @@ Module ModuleClassify
                             For i As Integer = 0 To Exdata.Count - 1
                                 Exdata(i) = CType(.ComboListClassify.Lines(0)(i).Tag, ChooseData)
                                 ' The rule run is the one the box shows; its Tag counts only for it.
-                                Exdata(i).Index = CType(.ComboListClassify.Lines(0)(i), ComboBox).SelectedIndex
+                                Exdata(i).Index = .ComboListClassify.Lines(0)(i).SelectedIndex
                             Next
                             For i As Integer = 0 To Exdata.Count - 1
-                                Rdata1(i) = CType(.ComboListClassify.Lines(1)(i), ComboBox).Text
+                                Rdata1(i) = .ComboListClassify.Lines(1)(i).Text
                             Next
                             For i As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                Rdata2(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2)(i), ComboBox).SelectedIndex}
+                                Rdata2(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2)(i).SelectedIndex}
                                 Select Case Rdata2(i).Index
                                     ' Only plain-text and extraction parts carry data; for other
                                     ' indexes Data stays unset.
                                     Case ReNameType.Intact_Str
-                                        Rdata2(i).Data = CType(.ComboListClassify.Lines(2)(i), ComboBox).Text
+                                        Rdata2(i).Data = .ComboListClassify.Lines(2)(i).Text
                                     Case ReNameType.Extract_Str
                                         Rdata2(i).Data = CType(.ComboListClassify.Lines(2)(i).Tag, ChooseData).Data
                                 End Select
@@ -170,10 +170,10 @@ Module ModuleClassify
                             Dim Exdata(.ComboListClassify.Lines(0).ComboCount - 1) As ChooseData
 
                             For i As Integer = 0 To .ComboListClassify.Lines(0).ComboCount - 1
-                                Exdata(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(0)(i), ComboBox).SelectedIndex}
+                                Exdata(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(0)(i).SelectedIndex}
                                 Select Case Exdata(i).Index
                                     Case ReNameType.Intact_Str
-                                        Exdata(i).Data = CType(.ComboListClassify.Lines(0)(i), ComboBox).Text
+                                        Exdata(i).Data = .ComboListClassify.Lines(0)(i).Text
                                     Case ReNameType.Extract_Str
                                         Exdata(i).Data = CType(.ComboListClassify.Lines(0)(i).Tag, ChooseData).Data
                                 End Select
@@ -187,24 +187,24 @@ Module ModuleClassify
                             Dim ExData(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             Dim RData(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For i As Integer = 0 To ExData.Count - 1
-                                ExData(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(1)(i), ComboBox).SelectedIndex}
+                                ExData(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(1)(i).SelectedIndex}
                                 Select Case ExData(i).Index
                                     Case ReNameType.Intact_Str
-                                        ExData(i).Data = CType(.ComboListClassify.Lines(1)(i), ComboBox).Text
+                                        ExData(i).Data = .ComboListClassify.Lines(1)(i).Text
                                     Case ReNameType.FileDate, ReNameType.FileEndDate
                                         ExData(i).Data = CType(.ComboListClassify.Lines(1)(i).Tag, ChooseData).Data
                                 End Select
                             Next
                             For i As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                RData(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2)(i), ComboBox).SelectedIndex}
+                                RData(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2)(i).SelectedIndex}
                                 Select Case RData(i).Index
                                     Case ReNameType.Intact_Str
-                                        RData(i).Data = CType(.ComboListClassify.Lines(2)(i), ComboBox).Text
+                                        RData(i).Data = .ComboListClassify.Lines(2)(i).Text
                                     Case ReNameType.Extract_Str
                                         RData(i).Data = CType(.ComboListClassify.Lines(2)(i).Tag, ChooseData).Data
                                 End Select
                             Next
-                            crtaction.BeginInvoke(Owner, GetFileNames(Owner), CType(.ComboListClassify.Lines(0)(0), ComboBox).SelectedIndex, ExData, RData, 10 - CType(.ComboListClassify.Lines(0)(1), ComboBox).SelectedIndex,
+                            crtaction.BeginInvoke(Owner, GetFileNames(Owner), .ComboListClassify.Lines(0)(0).SelectedIndex, ExData, RData, 10 - .ComboListClassify.Lines(0)(1).SelectedIndex,
                                               .RadioFile.Checked,
                                               .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
@@ -216,22 +216,22 @@ Module ModuleClassify
                             Dim ExData(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             Dim RData(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For i As Integer = 0 To ExData.Count - 1
-                                ExData(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(1)(i), ComboBox).SelectedIndex}
+                                ExData(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(1)(i).SelectedIndex}
                                 Select Case ExData(i).Index
                                     Case ReNameType.Intact_Str
-                                        ExData(i).Data = CType(.ComboListClassify.Lines(1)(i), ComboBox).Text
+                                        ExData(i).Data = .ComboListClassify.Lines(1)(i).Text
                                 End Select
                             Next
                             For i As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                RData(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2)(i), ComboBox).SelectedIndex}
+                                RData(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2)(i).SelectedIndex}
                                 Select Case RData(i).Index
                                     Case ReNameType.Intact_Str
-                                        RData(i).Data = CType(.ComboListClassify.Lines(2)(i), ComboBox).Text
+                                        RData(i).Data = .ComboListClassify.Lines(2)(i).Text
                                     Case ReNameType.Extract_Str
                                         RData(i).Data = CType(.ComboListClassify.Lines(2)(i).Tag, ChooseData).Data
                                 End Select
                             Next
-                            crtaction.BeginInvoke(Owner, GetFileNames(Owner), ExData, RData, 10 - CType(.ComboListClassify.Lines(0)(0), ComboBox).SelectedIndex,
+                            crtaction.BeginInvoke(Owner, GetFileNames(Owner), ExData, RData, 10 - .ComboListClassify.Lines(0)(0).SelectedIndex,
                                               .RadioFile.Checked,
                                               .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)
@@ -242,22 +242,22 @@ Module ModuleClassify
                             Dim ExData(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             Dim RData(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For i As Integer = 0 To ExData.Count - 1
-                                ExData(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(1)(i), ComboBox).SelectedIndex}
+                                ExData(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(1)(i).SelectedIndex}
                                 Select Case ExData(i).Index
                                     Case ReNameType.Intact_Str
-                                        ExData(i).Data = CType(.ComboListClassify.Lines(1)(i), ComboBox).Text
+                                        ExData(i).Data = .ComboListClassify.Lines(1)(i).Text
                                 End Select
                             Next
                             For i As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                RData(i) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2)(i), ComboBox).SelectedIndex}
+                                RData(i) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2)(i).SelectedIndex}
                                 Select Case RData(i).Index
                                     Case ReNameType.Intact_Str
-                                        RData(i).Data = CType(.ComboListClassify.Lines(2)(i), ComboBox).Text
+                                        RData(i).Data = .ComboListClassify.Lines(2)(i).Text
                                     Case ReNameType.Extract_Str
                                         RData(i).Data = CType(.ComboListClassify.Lines(2)(i).Tag, ChooseData).Data
                                 End Select
                             Next
-                            crtaction.BeginInvoke(Owner, GetFileNames(Owner), ExData, RData, 10 - CType(.ComboListClassify.Lines(0)(0), ComboBox).SelectedIndex,
+                            crtaction.BeginInvoke(Owner, GetFileNames(Owner), ExData, RData, 10 - .ComboListClassify.Lines(0)(0).SelectedIndex,
                                               .RadioFile.Checked,
                                               .ComboClassifyAction.SelectedIndex = 0, crtcallback, Nothing,
                                               Nothing)

@@ -38,7 +38,7 @@ Module ModuleCommon
                         .Items.Add(Tmp)
                     Next
                 End With
-                CType(.ComboListCommon.Lines(0).Combos(0), ComboBox).SelectedIndex = 0
+                .ComboListCommon.Lines(0).Combos(0).SelectedIndex = 0
                 With .ComboListCommon.Lines(1)
                     ' Remove the previous mode's combos before adding new ones, or stale entries
                     ' with shifted indexes would remain.
@@ -48,7 +48,7 @@ Module ModuleCommon
                     .DefaultComboItems.Add("序号")
                     .DefaultComboItems.Add("日期")
                     ' Folder mode starts with a single combo set to the folder name.
-                    CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+                    .AddCombo(-1).SelectedIndex = 0
                 End With
             ElseIf .RadioFile.Checked = True Then
                 With .ComboListCommon.Lines(0).Combos(0)
@@ -57,7 +57,7 @@ Module ModuleCommon
                         .Items.Add(Tmp)
                     Next
                 End With
-                CType(.ComboListCommon.Lines(0).Combos(0), ComboBox).SelectedIndex = 0
+                .ComboListCommon.Lines(0).Combos(0).SelectedIndex = 0
                 With .ComboListCommon.Lines(1)
                     .Clear()
                     .DefaultComboItems.Clear()
@@ -67,13 +67,13 @@ Module ModuleCommon
                     .DefaultComboItems.Add("日期")
                     ' File mode starts with two combos, name then extension, so the default
                     ' preview keeps the original full name.
-                    CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
-                    CType(.AddCombo(-1), ComboBox).SelectedIndex = 1
+                    .AddCombo(-1).SelectedIndex = 0
+                    .AddCombo(-1).SelectedIndex = 1
                 End With
             End If
-            CType(.ComboListCommon.Lines(0).Combos(0), ComboBox).SelectedIndex = 0
+            .ComboListCommon.Lines(0).Combos(0).SelectedIndex = 0
             ' Index 0 of the tick-rule combo is the no-op entry checked in ChooseItemCommon.
-            CType(.ComboListCommon.Lines(0).Combos(1), ComboBox).SelectedIndex = 0
+            .ComboListCommon.Lines(0).Combos(1).SelectedIndex = 0
             .TabCommon.Refresh()
         End With
     End Sub
@@ -98,7 +98,7 @@ Module ModuleCommon
                     Next
                 Else
                     If Owner.RadioFile.Checked = True Then
-                        Select Case CType(.Combos(0), ComboBox).SelectedIndex
+                        Select Case .Combos(0).SelectedIndex
                             Case 0
                                 For Each TmpItem As ListViewItem In Owner.ListFiles.CheckedItems
                                     RtStr(Num) = TmpItem.Text
@@ -125,7 +125,7 @@ Module ModuleCommon
                                 Next
                         End Select
                     Else
-                        Select Case CType(.Combos(0), ComboBox).SelectedIndex
+                        Select Case .Combos(0).SelectedIndex
                             Case 0
                                 For Each TmpItem As ListViewItem In Owner.ListFiles.CheckedItems
                                     RtStr(Num) = TmpItem.Text
@@ -149,7 +149,7 @@ Module ModuleCommon
                     Next
                 Else
                     If Owner.RadioFile.Checked = True Then
-                        Select Case CType(.Combos(0), ComboBox).SelectedIndex
+                        Select Case .Combos(0).SelectedIndex
                             Case 0
                                 For Each TmpItem As ListViewItem In Owner.ListFiles.SelectedItems
                                     RtStr(Num) = TmpItem.Text
@@ -173,7 +173,7 @@ Module ModuleCommon
                                 Next
                         End Select
                     Else
-                        Select Case CType(.Combos(0), ComboBox).SelectedIndex
+                        Select Case .Combos(0).SelectedIndex
                             Case 0
                                 For Each TmpItem As ListViewItem In Owner.ListFiles.SelectedItems
                                     RtStr(Num) = TmpItem.Text
@@ -196,7 +196,7 @@ Module ModuleCommon
     Friend Sub ChooseItemCommon(ByVal Owner As FormMain)
         ' Entry 0 of the rule list ticks nothing. Exit before the form is disabled, or it would
         ' stay disabled with no callback to restore it.
-        If CType(Owner.ComboListCommon.Lines(0).Combos(1), ComboBox).SelectedIndex = 0 Then Exit Sub
+        If Owner.ComboListCommon.Lines(0).Combos(1).SelectedIndex = 0 Then Exit Sub
 
         SetFormState(Owner, False)
 
@@ -216,7 +216,7 @@ Module ModuleCommon
         Dim Choose12Del As DoChooseFileDelegate
 
         With Owner.ComboListCommon.Lines(0)
-            Select Case CType(.Combos(1), ComboBox).SelectedIndex
+            Select Case .Combos(1).SelectedIndex
                 Case 1
                     Choose1Del = New DoChooseDelegate(AddressOf Choose1)
                     ' GetFileNames is evaluated here on the UI thread before BeginInvoke. The
@@ -341,13 +341,13 @@ Module ModuleCommon
 
         If Owner.RadioFile.Checked = True Then
             For TmpIndex As Integer = 0 To Owner.ComboListCommon.Lines(1).ComboCount - 1
-                Select Case CType(Owner.ComboListCommon.Lines(1).Combos(TmpIndex), ComboBox).SelectedIndex
+                Select Case Owner.ComboListCommon.Lines(1).Combos(TmpIndex).SelectedIndex
                     ' Index -1 means the combo holds text typed by the user rather than a list
                     ' entry. That text is passed on as fixed text.
                     Case -1
                         TmpChooseData(TmpIndex) = New ChooseData With _
                         {.Index = -1, _
-                        .Data = CType(Owner.ComboListCommon.Lines(1).Combos(TmpIndex), ComboBox).Text}
+                        .Data = Owner.ComboListCommon.Lines(1).Combos(TmpIndex).Text}
                     Case 0
                         TmpChooseData(TmpIndex) = New ChooseData With _
                         {.Index = 0}
@@ -368,11 +368,11 @@ Module ModuleCommon
             Next
         Else
             For TmpIndex As Integer = 0 To Owner.ComboListCommon.Lines(1).ComboCount - 1
-                Select Case CType(Owner.ComboListCommon.Lines(1).Combos(TmpIndex), ComboBox).SelectedIndex
+                Select Case Owner.ComboListCommon.Lines(1).Combos(TmpIndex).SelectedIndex
                     Case -1
                         TmpChooseData(TmpIndex) = New ChooseData With _
                         {.Index = -1, _
-                        .Data = CType(Owner.ComboListCommon.Lines(1).Combos(TmpIndex), ComboBox).Text}
+                        .Data = Owner.ComboListCommon.Lines(1).Combos(TmpIndex).Text}
                     Case 0
                         TmpChooseData(TmpIndex) = New ChooseData With _
                         {.Index = 0}

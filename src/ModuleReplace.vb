@@ -128,8 +128,8 @@ Module ModuleReplace
             Next
             ' Same space-then-empty assignment as in RefreshReplace, so the new segment combo
             ' starts blank instead of on an option.
-            CType(.AddCombo(-1), LimitCombo).Text = " "
-            CType(.Item(0), LimitCombo).Text = ""
+            .AddCombo(-1).Text = " "
+            .Item(0).Text = ""
         End With
     End Sub
     Friend Sub ClearLines12Replace(ByRef Owner As FormMain)
@@ -143,14 +143,14 @@ Module ModuleReplace
     ''' </summary>
     Friend Function GetFormatTypeReplace(ByRef Owner As FormMain, ByVal ComboIndex As Integer) As ReplaceL3Format
         With Owner.ComboListReplace
-            Dim SelIndex As Integer = CType(.Lines(2)(ComboIndex), LimitCombo).SelectedIndex
+            Dim SelIndex As Integer = .Lines(2)(ComboIndex).SelectedIndex
             If SelIndex = -1 Then
                 Dim tmpL3 As ReplaceL3Format
                 With tmpL3
                     ' Typed text that matches no list item becomes a literal piece of output,
                     ' marked by ComboIndex -1.
                     .ComboIndex = -1
-                    .Data = CType(Owner.ComboListReplace.Lines(2)(ComboIndex), LimitCombo).Text
+                    .Data = Owner.ComboListReplace.Lines(2)(ComboIndex).Text
                 End With
                 Return tmpL3
             End If
@@ -158,7 +158,7 @@ Module ModuleReplace
             Dim tmpCount As Integer
             For i As Integer = 0 To .Lines(1).ComboCount - 1
                 tmpCount = 0
-                Select Case CType(.Lines(1)(i), LimitCombo).SelectedIndex
+                Select Case .Lines(1)(i).SelectedIndex
                     ' The cases map a line-1 segment kind to its option list: 0 Chinese, 1 and 3
                     ' letters, 2 and 4 numbers, and 5, 6 or a typed segment (-1) the generic list.
                     ' This mapping must stay identical to the one in SetComboLine2FormatReplace,
@@ -199,7 +199,7 @@ Module ModuleReplace
                     ' keep them in the combo's Tag. The option numbers below must agree with the
                     ' Tag-copying cases in ReplaceReplace.
                     If Not .Lines(2)(ComboIndex).Tag Is Nothing Then
-                        Select Case CType(.Lines(1)(i), LimitCombo).SelectedIndex
+                        Select Case .Lines(1)(i).SelectedIndex
                             Case -1, 5, 6
                                 Select Case tmpL3.SelectIndex
                                     Case 1
@@ -238,7 +238,7 @@ Module ModuleReplace
             .Clear()
             .DefaultComboItems.Clear()
             For r As Integer = 0 To Owner.ComboListReplace.Lines(1).ComboCount - 1
-                Select Case CType(Owner.ComboListReplace.Lines(1)(r), LimitCombo).SelectedIndex
+                Select Case Owner.ComboListReplace.Lines(1)(r).SelectedIndex
                     Case 5, 6, -1
                         Dim tmp As String
                         For Each tmp In ReplaceNonStr
@@ -282,7 +282,7 @@ Module ModuleReplace
                 ' With no items, Count - 1 is -1, which gives an empty array rather than an error.
                 ReDim FileNames(Owner.ListFiles.CheckedItems.Count - 1)
                 If Owner.RadioFile.Checked = True Then
-                    Select Case CType(.Item(0), LimitCombo).SelectedIndex
+                    Select Case .Item(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In Owner.ListFiles.CheckedItems
                                 FileNames(i) = itm.Text
@@ -310,7 +310,7 @@ Module ModuleReplace
                         Case Else
                     End Select
                 Else
-                    Select Case CType(.Item(0), LimitCombo).SelectedIndex
+                    Select Case .Item(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In Owner.ListFiles.CheckedItems
                                 FileNames(i) = itm.Text
@@ -327,7 +327,7 @@ Module ModuleReplace
             Else
                 ReDim FileNames(Owner.ListFiles.SelectedItems.Count - 1)
                 If Owner.RadioFile.Checked = True Then
-                    Select Case CType(.Item(0), LimitCombo).SelectedIndex
+                    Select Case .Item(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In Owner.ListFiles.SelectedItems
                                 FileNames(i) = itm.Text
@@ -352,7 +352,7 @@ Module ModuleReplace
                         Case Else
                     End Select
                 Else
-                    Select Case CType(.Item(0), LimitCombo).SelectedIndex
+                    Select Case .Item(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In Owner.ListFiles.SelectedItems
                                 FileNames(i) = itm.Text
@@ -382,16 +382,16 @@ Module ModuleReplace
             Call SetFormState(Owner, False)
             Dim FileNames() As String = GetFileNames(Owner)
             Dim i As Integer
-            Select Case CType(Owner.ComboListReplace.Lines(0)(1), LimitCombo).SelectedIndex
+            Select Case Owner.ComboListReplace.Lines(0)(1).SelectedIndex
                 Case -1
                     '自定义字符串(包含)
                     Dim SelectData(.ComboCount - 1) As ChooseData
                     For i = 0 To .ComboCount - 1
                         SelectData(i) = New ChooseData
-                        SelectData(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelectData(i).Index = .Item(i).SelectedIndex
                         Select Case SelectData(i).Index
                             Case -1
-                                SelectData(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelectData(i).Data = .Item(i).Text
                             Case 1
                                 SelectData(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -401,16 +401,16 @@ Module ModuleReplace
                     Dim DlgtmpChangeName As New DoTmpChangeName(AddressOf FinishChange)
                     ' Typed text in the match-kind combo (SelectedIndex -1) is the literal string
                     ' to find.
-                    DelgLocal.BeginInvoke(Owner, FileNames, CType(Owner.ComboListReplace.Lines(0)(1), LimitCombo).Text, SelectData, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
+                    DelgLocal.BeginInvoke(Owner, FileNames, Owner.ComboListReplace.Lines(0)(1).Text, SelectData, DlgtmpChangeName, AddressOf ReplaceEnded, Owner)
                 Case 0
                     '该汉字
                     Dim SelectData(.ComboCount - 1) As ChooseData
                     For i = 0 To .ComboCount - 1
                         SelectData(i) = New ChooseData
-                        SelectData(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelectData(i).Index = .Item(i).SelectedIndex
                         Select Case SelectData(i).Index
                             Case -1
-                                SelectData(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelectData(i).Data = .Item(i).Text
                             Case 4
                                 SelectData(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -425,10 +425,10 @@ Module ModuleReplace
                     Dim SelectData(.ComboCount - 1) As ChooseData
                     For i = 0 To .ComboCount - 1
                         SelectData(i) = New ChooseData
-                        SelectData(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelectData(i).Index = .Item(i).SelectedIndex
                         Select Case SelectData(i).Index
                             Case -1
-                                SelectData(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelectData(i).Data = .Item(i).Text
                             Case 4
                                 SelectData(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -443,10 +443,10 @@ Module ModuleReplace
                     Dim SelectData(.ComboCount - 1) As ChooseData
                     For i = 0 To .ComboCount - 1
                         SelectData(i) = New ChooseData
-                        SelectData(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelectData(i).Index = .Item(i).SelectedIndex
                         Select Case SelectData(i).Index
                             Case -1
-                                SelectData(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelectData(i).Data = .Item(i).Text
                             Case 1, 2, 3
                                 SelectData(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -462,10 +462,10 @@ Module ModuleReplace
                     ReDim SelectRange(.ComboCount - 1)
                     For i = 0 To .ComboCount - 1
                         SelectRange(i) = New ChooseData
-                        SelectRange(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelectRange(i).Index = .Item(i).SelectedIndex
                         Select Case SelectRange(i).Index
                             Case -1
-                                SelectRange(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelectRange(i).Data = .Item(i).Text
                             Case 4
                                 SelectRange(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -483,10 +483,10 @@ Module ModuleReplace
                     ReDim SelectRange(.ComboCount - 1)
                     For i = 0 To .ComboCount - 1
                         SelectRange(i) = New ChooseData
-                        SelectRange(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelectRange(i).Index = .Item(i).SelectedIndex
                         Select Case SelectRange(i).Index
                             Case -1
-                                SelectRange(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelectRange(i).Data = .Item(i).Text
                             Case 1, 2, 3
                                 SelectRange(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -502,10 +502,10 @@ Module ModuleReplace
                     ReDim SelRange(.ComboCount - 1)
                     For i = 0 To .ComboCount - 1
                         SelRange(i) = New ChooseData
-                        SelRange(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelRange(i).Index = .Item(i).SelectedIndex
                         Select Case SelRange(i).Index
                             Case -1
-                                SelRange(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelRange(i).Data = .Item(i).Text
                             ' For format modes, segments 3, 4 and 5 (letter range, number range,
                             ' fixed length) keep their settings in the Tag.
                             Case 3, 4, 5
@@ -528,10 +528,10 @@ Module ModuleReplace
                     ReDim SelRange(.ComboCount - 1)
                     For i = 0 To .ComboCount - 1
                         SelRange(i) = New ChooseData
-                        SelRange(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelRange(i).Index = .Item(i).SelectedIndex
                         Select Case SelRange(i).Index
                             Case -1
-                                SelRange(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelRange(i).Data = .Item(i).Text
                             Case 3, 4, 5
                                 SelRange(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -551,10 +551,10 @@ Module ModuleReplace
                     ReDim SelRange(.ComboCount - 1)
                     For i = 0 To .ComboCount - 1
                         SelRange(i) = New ChooseData
-                        SelRange(i).Index = CType(.Item(i), LimitCombo).SelectedIndex
+                        SelRange(i).Index = .Item(i).SelectedIndex
                         Select Case SelRange(i).Index
                             Case -1
-                                SelRange(i).Data = CType(.Item(i), LimitCombo).Text
+                                SelRange(i).Data = .Item(i).Text
                             Case 1
                                 SelRange(i) = CType(.Item(i).Tag, ChooseData)
                             Case Else
@@ -1394,7 +1394,7 @@ NextFile:
             Dim i As Integer
             If Owner.Check.Checked Then
                 If Owner.RadioFile.Checked Then
-                    Select Case CType(Owner.ComboListReplace.Lines(0)(0), LimitCombo).SelectedIndex
+                    Select Case Owner.ComboListReplace.Lines(0)(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In .CheckedItems
                                 itm.Text = RtNames(i)
@@ -1439,7 +1439,7 @@ NextFile:
                         Case Else
                     End Select
                 Else
-                    Select Case CType(Owner.ComboListReplace.Lines(0)(0), LimitCombo).SelectedIndex
+                    Select Case Owner.ComboListReplace.Lines(0)(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In .CheckedItems
                                 itm.Text = RtNames(i)
@@ -1459,7 +1459,7 @@ NextFile:
                 End If
             Else
                 If Owner.RadioFile.Checked Then
-                    Select Case CType(Owner.ComboListReplace.Lines(0)(0), LimitCombo).SelectedIndex
+                    Select Case Owner.ComboListReplace.Lines(0)(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In .SelectedItems
                                 itm.Text = RtNames(i)
@@ -1497,7 +1497,7 @@ NextFile:
                             Next
                     End Select
                 Else
-                    Select Case CType(Owner.ComboListReplace.Lines(0)(0), LimitCombo).SelectedIndex
+                    Select Case Owner.ComboListReplace.Lines(0)(0).SelectedIndex
                         Case 0
                             For Each itm As ListViewItem In .SelectedItems
                                 itm.Text = RtNames(i)

@@ -7,7 +7,7 @@ Imports System.CodeDom.Compiler
 ''' calculation.calculate(x). GenerateMode 0 uses Integer and 1 uses Decimal.
 ''' </summary>
 Public Class CodeBlocks
-    Private ResultProgress As MethodInfo
+    Private CalculateMethod As MethodInfo
     Sub New(ByVal formula As String, ByVal GenerateMode As Integer)
         Dim VB As New VBCodeProvider
         Dim CP As New CompilerParameters()
@@ -26,7 +26,7 @@ Public Class CodeBlocks
         ' Any compile error raises error 513 with every message on its own line, so a constructed
         ' instance always has a method to call.
         If CR.Errors.Count > 0 Then Err.Raise(513, Me, CreateErrorDescription(CR.Errors))
-        ResultProgress = CR.CompiledAssembly.GetType("calculation").GetMethod("calculate")
+        CalculateMethod = CR.CompiledAssembly.GetType("calculation").GetMethod("calculate")
     End Sub
 
     ''' <summary>
@@ -52,7 +52,7 @@ Public Class CodeBlocks
 
     Public Function DoWork(ByVal ParamArray parameters() As Object) As Object
         ' Pass one argument of the mode's type. The target is Nothing because calculate is Shared.
-        Return ResultProgress.Invoke(Nothing, parameters)
+        Return CalculateMethod.Invoke(Nothing, parameters)
     End Function
 
     Private Shared Function CreateErrorDescription(ByRef Errors As CompilerErrorCollection) As String

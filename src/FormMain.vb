@@ -1258,8 +1258,8 @@ Public Class FormMain
     End Sub
 
     Private Sub LinkAbout_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkAbout.LinkClicked
-        Dim NewLink As New FormAbout
-        NewLink.ShowDialog(Me)
+        Dim About As New FormAbout
+        About.ShowDialog(Me)
     End Sub
 
 

@@ -428,7 +428,6 @@ Module ModuleClassify
         Dim m, n As Integer
         Dim PreTime As Date
         Dim dTime As Date
-        Dim dTimeSum As Date
         Try
             If IsFile Then
                 Select Case DateType
@@ -471,34 +470,34 @@ Module ModuleClassify
                     Case 0
                         For Each h In FileNames
                             Dim Info As New FileInfo(h)
-                            dTimeSum = Info.CreationTime
-                            If Ddic.ContainsKey(dTimeSum) Then
-                                Ddic(dTimeSum).Add(h)
+                            dTime = Info.CreationTime
+                            If Ddic.ContainsKey(dTime) Then
+                                Ddic(dTime).Add(h)
                             Else
-                                Ddic.Add(dTimeSum, New List(Of String))
-                                Ddic(dTimeSum).Add(h)
+                                Ddic.Add(dTime, New List(Of String))
+                                Ddic(dTime).Add(h)
                             End If
                         Next
                     Case 1
                         For Each h In FileNames
                             Dim Info As New DirectoryInfo(h)
-                            dTimeSum = Info.LastWriteTime
-                            If Ddic.ContainsKey(dTimeSum) Then
-                                Ddic(dTimeSum).Add(h)
+                            dTime = Info.LastWriteTime
+                            If Ddic.ContainsKey(dTime) Then
+                                Ddic(dTime).Add(h)
                             Else
-                                Ddic.Add(dTimeSum, New List(Of String))
-                                Ddic(dTimeSum).Add(h)
+                                Ddic.Add(dTime, New List(Of String))
+                                Ddic(dTime).Add(h)
                             End If
                         Next
                     Case 2
                         For Each h In FileNames
                             Dim Info As New DirectoryInfo(h)
-                            dTimeSum = Info.LastAccessTime
-                            If Ddic.ContainsKey(dTimeSum) Then
-                                Ddic(dTimeSum).Add(h)
+                            dTime = Info.LastAccessTime
+                            If Ddic.ContainsKey(dTime) Then
+                                Ddic(dTime).Add(h)
                             Else
-                                Ddic.Add(dTimeSum, New List(Of String))
-                                Ddic(dTimeSum).Add(h)
+                                Ddic.Add(dTime, New List(Of String))
+                                Ddic(dTime).Add(h)
                             End If
                         Next
                 End Select
@@ -623,7 +622,7 @@ Module ModuleClassify
             If IsFile Then
                 For Each h As String In FileNames
                     Dim Info As New FileInfo(h)
-                    dTime = CType(Info.Length, Decimal)
+                    dTime = Info.Length
                     If Ddic.ContainsKey(dTime) Then
                         Ddic(dTime).Add(h)
                     Else

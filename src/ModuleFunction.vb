@@ -216,7 +216,7 @@ Module ModuleFunction
             MathFolderLength += MathFolderLength(I)
         Next
         For Each I As String In Directory.GetFiles(Folder)
-            MathFolderLength += Decimal.Parse(New FileInfo(I).Length)
+            MathFolderLength += New FileInfo(I).Length
         Next
     End Function
 
